@@ -1,0 +1,160 @@
+Option Strict On
+Partial Friend Class frmOption
+
+    Friend Sub New()
+        MyBase.New()
+
+        'この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+        ' OK starts disabled in the designer and is enabled only when L0.C11(False) returns True.
+        If L0.C11(False) Then
+            cmdOK.Enabled = True
+        End If
+
+        ' NumericUpDown throws if the value lies outside its designer range of 0 to 6.
+        nudDecimalPlaces.Value = CType(N0.F13, Integer)
+        ' Oracle不具合対応
+        chkBug4044091.Checked = N0.I13
+
+        ' フォント設定
+        m_font = N0.G13
+        ' Shown as name and point size, e.g. "MS UI Gothic, 9pt".
+        txtFont.Text = m_font.Name & ", " & m_font.SizeInPoints & "pt"
+        m_plFont = N0.H13
+        txtPlFont.Text = m_plFont.Name & ", " & m_plFont.SizeInPoints & "pt"
+
+        ' DBMS_OUTPUTのバッファサイズ
+        nudOutputBuffer.Value = CType(N0.K13, Decimal)
+
+        ' 実行時のソースを保存する
+        chkSaveSource.Checked = N0.L13
+    End Sub
+
+    ' ファイル出力用フォント
+    Private m_font As Font
+    ' PL/SQL編集用フォント
+    Private m_plFont As Font
+
+
+    ' ファイル出力用フォント設定
+    Private Sub cmdFontExt_Click(ByVal sender As System.Object, _
+     ByVal e As System.EventArgs) Handles cmdFontExt.Click
+
+        dlgFont.Font = m_font
+        ' Cancel keeps the current font.
+        If dlgFont.ShowDialog <> DialogResult.Cancel Then
+            m_font = dlgFont.Font
+            Dim text1 As String = txtFont.Text
+            txtFont.Text = m_font.Name & ", " & m_font.SizeInPoints & "pt"
+            text1 = Nothing
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Settings go into N0 before the file is written, so they apply for this session even if
+    ''' saving fails. Errors go to L0.E11 and the dialog closes either way.
+    ''' </summary>
+    Private Sub cmdOK_Click(ByVal sender As System.Object, _
+     ByVal e As System.EventArgs) Handles cmdOK.Click
+
+
+        Try
+            Dim xmldoc As New System.Xml.XmlDocument
+            Dim root As System.Xml.XmlElement
+
+            ' 値を設定
+            ' Oracle不具合対応
+            N0.I13 = chkBug4044091.Checked
+            ' 小数部の桁数
+            N0.F13 = CType(nudDecimalPlaces.Value, String)
+            ' ファイル出力用フォント
+            N0.G13 = Me.m_font
+            ' PL/SQL編集用フォント
+            N0.H13 = Me.m_plFont
+            ' DBMS_OUTPUTのバッファサイズ
+            N0.K13 = CType(CType(nudOutputBuffer.Value, String), Integer)
+            ' 実行時のソースを保存する
+            N0.L13 = chkSaveSource.Checked
+
+            ' The Finally block writes the elements after either load branch. RemoveAll drops
+            ' every existing child and attribute, so the file ends up holding only the elements
+            ' written below.
+            Try
+                xmldoc.Load(N0.D13)
+                root = xmldoc.DocumentElement
+                root.RemoveAll()
+            Catch ex As IO.FileNotFoundException
+                ' A missing options file is not an error; writing starts from an empty options
+                ' root.
+                xmldoc.LoadXml("<?xml version=""1.0""?><options></options>")
+                root = xmldoc.DocumentElement
+            Catch ex As Exception
+                ' 不明なエラー
+                L0.E11(ex, "")
+            Finally
+                Dim elem As System.Xml.XmlElement
+
+                elem = xmldoc.CreateElement("OutputBuffer")
+                ' The buffer size ranges from 0 to 1,000,000 in steps of 2000.
+                elem.InnerText = CType(N0.K13, String)
+                root.AppendChild(elem)
+                elem = xmldoc.CreateElement("DecimalPlaces")
+                elem.InnerText = N0.F13
+                root.AppendChild(elem)
+                elem = xmldoc.CreateElement("FontName")
+                elem.InnerText = m_font.Name
+                root.AppendChild(elem)
+                elem = xmldoc.CreateElement("FontSize")
+                elem.InnerText = CType(m_font.SizeInPoints, String)
+                root.AppendChild(elem)
+                elem = xmldoc.CreateElement("PlFontName")
+                elem.InnerText = m_plFont.Name
+                root.AppendChild(elem)
+                elem = xmldoc.CreateElement("PlFontSize")
+                elem.InnerText = CType(m_plFont.SizeInPoints, String)
+                root.AppendChild(elem)
+                elem = xmldoc.CreateElement("SaveSource")
+                root.AppendChild(elem)
+                ' Written as "True" or "False".
+                elem.InnerText = CType(chkSaveSource.Checked, String)
+
+                xmldoc.Save(N0.D13)
+            End Try
+            If Not (N0.G13.Equals(m_font)) Then
+                N0.G13 = m_font
+            End If
+            If Not (N0.H13.Equals(m_plFont)) Then
+                N0.H13 = m_plFont
+            End If
+        Catch ex As Exception
+            L0.E11(ex, "")
+        End Try
+
+        Me.Close()
+    End Sub
+
+
+    ' PL/SQL編集用フォント設定
+    Private Sub cmdPlFontExt_Click(ByVal sender As System.Object, _
+     ByVal e As System.EventArgs) Handles cmdPlFontExt.Click
+
+        dlgFont.Font = m_plFont
+        If dlgFont.ShowDialog <> DialogResult.Cancel Then
+            m_plFont = dlgFont.Font
+            Dim text1 As String = txtPlFont.Text
+            txtPlFont.Text = m_plFont.Name & ", " & m_plFont.SizeInPoints & "pt"
+            text1 = Nothing
+        End If
+
+    End Sub
+
+    Private Sub frmOption_Help(ByVal sender As Object, _
+     ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
+
+        L0.G11(Me, "option.html")
+
+    End Sub
+
+End Class

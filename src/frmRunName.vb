@@ -1,0 +1,61 @@
+Option Explicit On 
+
+Friend Class frmRunName
+
+    Friend Sub New()
+        MyBase.New()
+        InitializeComponent()
+
+        ' When saving source is disabled the box is forced off, so buf(2) is then always False.
+        If ProfilerInfo.SaveSourceEnabled Then
+            Me.chkSaveSource.Checked = ProfilerInfo.SaveSource
+            Me.chkSaveSource.Enabled = True
+        Else
+            Me.chkSaveSource.Checked = False
+            Me.chkSaveSource.Enabled = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' cmdOK has DialogResult OK, so every click also closes the form. An empty trimmed comment
+    ''' sets cancelClosing to keep the dialog open. Tag gets the comment, notes and save-source flag
+    ''' only on success.
+    ''' </summary>
+    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        Dim buf(2) As Object
+
+        buf(0) = Me.txtRunComment.Text.Trim
+        ' buf is Object, so Length is late-bound and relies on Option Strict being off here.
+        If buf(0).Length = 0 Then
+            MessageBox.Show("コメントが記入されていません。" + Environment.NewLine + _
+                            "コメントを入力してください。", _
+                            "コメント", _
+                            MessageBoxButtons.OK, _
+                            MessageBoxIcon.Warning)
+
+            Me.txtRunComment.Select()
+            Me.cancelClosing = True
+        Else
+            buf(1) = Me.txtRunComment1.Text.Trim
+            buf(2) = Me.chkSaveSource.Checked
+            Me.Tag = buf
+        End If
+    End Sub
+
+    Private cancelClosing As Boolean = False
+    ''' <summary>
+    ''' Consumes the flag once, so only the close started by that OK click is cancelled. A later
+    ''' Cancel, Esc or close-box click still closes the dialog.
+    ''' </summary>
+    Private Sub frmRunName_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If Me.cancelClosing Then
+            Me.cancelClosing = False
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub frmRunName_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
+        Common.ShowHelp(Me, "profile-start.html")
+    End Sub
+   
+End Class
