@@ -107,7 +107,7 @@ Class Common
         ' Set here rather than in the shared constructor, so CheckLicense must not run before
         ' Main.
         LicenseFile = AppPath + _
-                Encoding.Unicode.GetString(N0.B13) + _
+                Encoding.Unicode.GetString(AppGlobals.ProfileExtensionBytes) + _
                 LicenseExt
         AppImages = New ImageList
 '-------------------------------------------------------------------------------
@@ -120,13 +120,13 @@ Class Common
             End With
         End With
 '-------------------------------------------------------------------------------
-        Dim frmLogin As New O0
-        Dim frmMain As M0
+        Dim frmLogin As New frmLogin
+        Dim frmMain As frmExecute
 
         ' The main form opens only when the login dialog returns OK, and only that path closes the
         ' shared connection.
         If frmLogin.ShowDialog = DialogResult.OK Then
-            frmMain = New M0
+            frmMain = New frmExecute
             frmMain.ShowDialog()
             Common.Conn.Close()
         End If

@@ -174,7 +174,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                     "実行時間(milli sec)", dgData.Font).Width) + 16)
-            .Format = "N" & N0.F13
+            .Format = "N" & AppGlobals.VersionText
         End With
 
         With colTotalOccur
@@ -192,7 +192,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                             "最短実行時間", dgData.Font).Width) + 16)
-            .Format = "N" & N0.F13
+            .Format = "N" & AppGlobals.VersionText
         End With
 
         With colMaxTime
@@ -201,7 +201,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                             "最長実行時間", dgData.Font).Width) + 16)
-            .Format = "N" & N0.F13
+            .Format = "N" & AppGlobals.VersionText
         End With
 
         With colAvgTime
@@ -210,7 +210,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                             "平均実行時間", dgData.Font).Width) + 16)
-            .Format = "N" & N0.F13
+            .Format = "N" & AppGlobals.VersionText
         End With
 
         With colText
@@ -260,10 +260,10 @@ Class ProfilePage : Inherits TabPage
                     If .Item("total_time") Is DBNull.Value Then
                         x("total_time") = DBNull.Value
                     Else
-                        ' All three time columns divide by the same N0.A13, so they share one
+                        ' All three time columns divide by the same AppGlobals.SizeLimit, so they share one
                         ' unit. Null values are copied as null instead of going through the
                         ' division.
-                        x("total_time") = .Item("total_time") / N0.A13
+                        x("total_time") = .Item("total_time") / AppGlobals.SizeLimit
                     End If
 
                     x("total_occur") = .Item("total_occur")
@@ -271,13 +271,13 @@ Class ProfilePage : Inherits TabPage
                     If .Item("min_time") Is DBNull.Value Then
                         x("min_time") = DBNull.Value
                     Else
-                        x("min_time") = .Item("min_time") / N0.A13
+                        x("min_time") = .Item("min_time") / AppGlobals.SizeLimit
                     End If
 
                     If .Item("max_time") Is DBNull.Value Then
                         x("max_time") = DBNull.Value
                     Else
-                        x("max_time") = .Item("max_time") / N0.A13
+                        x("max_time") = .Item("max_time") / AppGlobals.SizeLimit
                     End If
 
                     x("text") = .Item("text")

@@ -24,7 +24,7 @@ Partial Friend Class ResultTabPage
         Me.txtResult.Multiline = True
         Me.txtResult.ReadOnly = True
         Me.txtResult.WordWrap = False
-        Me.txtResult.Font = N0.H13
+        Me.txtResult.Font = AppGlobals.SecondaryFont
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtResult})
 
     End Sub

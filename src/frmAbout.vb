@@ -16,7 +16,7 @@ Friend Class frmAbout
             ' A database failure only leaves lblDB unset. It is reported and the rest of the setup
             ' still runs.
             Try
-                With Common.OraCommand
+                With Common.Cmd
 
                     .CommandText = "Select banner from v$version where banner Like 'Oracle%Release%' or " + _
                                    "banner like 'Personal Oracle%Release%'"
@@ -24,7 +24,7 @@ Friend Class frmAbout
                     Me.lblDB.Text = buf + _
                                     Environment.NewLine + _
                                     "PL/SQL Profiler API Version " + _
-                                    ProfilerInfo.ApiVersion
+                                    AppGlobals.DataPath
 
                 End With
             Catch oraExp As System.Data.OracleClient.OracleException
@@ -40,7 +40,7 @@ Friend Class frmAbout
             Finally
                 ' Clears the parameters on the command held by Common, whether or not the query
                 ' failed.
-                Common.OraCommand.Parameters.Clear()
+                Common.Cmd.Parameters.Clear()
             End Try
 
             Dim red As Integer = 255
@@ -104,10 +104,10 @@ Friend Class frmAbout
     End Sub
 
     ''' <summary>
-    ''' Only an OK result from frmRegist hides the button and appends the name with a space.
+    ''' Only an OK result from frmLicense hides the button and appends the name with a space.
     ''' </summary>
     Private Sub cmdRegist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRegist.Click
-        Dim buf As New frmRegist
+        Dim buf As New frmLicense
         If buf.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.cmdRegist.Visible = False
             Me.lblLicenseTo.Text += " " + Common.LicenseName

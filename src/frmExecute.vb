@@ -13,7 +13,7 @@ Friend Class frmExecute
 		InitializeComponent()
 		'''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 		Call InitializeForm()
-		Me.Icon = CType(resMain.GetObject("icon"), System.Drawing.Icon)
+		Me.Icon = CType(Common.ResManager.GetObject("icon"), System.Drawing.Icon)
 		Me.Text = "Profile Shower for PL/SQL"
 		' Show the editor as the focused control once the form opens.
 		Me.rtxtProcedure.Select()
@@ -26,18 +26,18 @@ Friend Class frmExecute
 		Call InitializeDatagridDetailColumns()
 		Call ApplyCurrentEnvironments()
 		Call ApplyCurrentFont()
-		' One transaction is kept open on cmdExecute for the form's lifetime. Every rollback or
+		' One transaction is kept open on Common.Cmd for the form's lifetime. Every rollback or
 		' commit below starts a new one straight away, so there is always one in place.
-		mdataTransaction = cn.BeginTransaction
-		cmdExecute.Transaction = mdataTransaction
+		mdataTransaction = Common.Conn.BeginTransaction
+		Common.Cmd.Transaction = mdataTransaction
 		Call RestoreToolBarStatus()
 	End Sub
 
 #End Region
 
-    Private rtxtProcedure As A1.PLSQLTextBox
-    Private datagridRuns As ProfileDataGrid
-    Private datagridUnits As ProfileDataGrid
+    Private rtxtProcedure As A1.RichTextBoxEx
+    Private datagridRuns As ReadOnlyGrid
+    Private datagridUnits As ReadOnlyGrid
     Private dataMasterUnit As System.Data.DataTable = New Data.DataTable("units")
     Private dataMasterRun As System.Data.DataTable = New Data.DataTable("runs")
     Private dsTableStyleUnits As System.Windows.Forms.DataGridTableStyle = New DataGridTableStyle
@@ -56,7 +56,7 @@ Friend Class frmExecute
     Private Shared bytesProfilerTitle As Byte() = New Byte() {85, 138, 161, 79, 72, 114}
 
 	Private Sub InitializeForm()
-		rtxtProcedure = New A1.PLSQLTextBox()
+		rtxtProcedure = New A1.RichTextBoxEx()
         rtxtProcedure.AcceptsTab = True
         rtxtProcedure.Dock = DockStyle.Fill
         rtxtProcedure.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
@@ -69,7 +69,7 @@ Friend Class frmExecute
 	End Sub
 
 	Private Sub InitializeObjects()
-		datagridRuns = New ProfileDataGrid
+		datagridRuns = New ReadOnlyGrid
 		CType(datagridRuns, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.tabpRuns.Controls.Add(datagridRuns)
 		datagridRuns.CaptionVisible = False
@@ -87,7 +87,7 @@ Friend Class frmExecute
 	End Sub
 
 	Private Sub InitializeDatagridDetail()
-		datagridUnits = New ProfileDataGrid
+		datagridUnits = New ReadOnlyGrid
 		CType(datagridUnits, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.tabpUnits.Controls.Add(datagridUnits)
 		datagridUnits.CaptionVisible = False
@@ -113,11 +113,11 @@ Friend Class frmExecute
 	''' </summary>
 	Private Sub ProfileDatabase()
 		Dim lngRunNumber As Long
-		Dim frmProfileDialog As frmProfile
+		Dim frmProfileDialog As frmRunName
 		' Filled from the dialog's Tag: (0) run comment, (1) second comment that may be empty, (2)
 		' whether to save unit source.
 		Dim objParameters(2) As Object
-		frmProfileDialog = New frmProfile
+		frmProfileDialog = New frmRunName
 		' An editor holding only whitespace counts as empty and is not run.
 		If rtxtProcedure.Text.Trim.Length = 0 Then
 			MessageBox.Show("プロシージャが入力されていません。" & Environment.NewLine & "分析対象のプロシージャを実行欄に記述してください。", "プロシージャが入力されていません", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -128,13 +128,13 @@ Friend Class frmExecute
 			frmProfileDialog = Nothing
 			' Created before execution so an Oracle error message can be collected into it.
 			' DBMS_OUTPUT text is put in front of it later.
-			Dim tabpOutput As New OutputTabPage
-			With cmdExecute
+			Dim tabpOutput As New ResultTabPage
+			With Common.Cmd
 				Try
 					' Output must be enabled in this session before the block runs, or the block's
 					' put_line text is not buffered for GetOutputBuffer.
 					.CommandText = "dbms_output.enable"
-					.Parameters.Add("buffer_size", OracleType.Number).Value = OutputBufferSize
+					.Parameters.Add("buffer_size", OracleType.Number).Value = AppGlobals.IntervalMilliseconds
 					.CommandType = CommandType.StoredProcedure
 					.ExecuteNonQuery()
 					.Parameters.Clear()
@@ -163,10 +163,10 @@ Friend Class frmExecute
 						' Turns LF into CRLF, then folds the CR CR LF this makes from an existing
 						' CRLF back to CRLF. For example, "a<CR><LF>b" becomes "a<CR><CR><LF>b"
 						' and then "a<CR><LF>b".
-						.strResult &= oraEx.Message.Replace(Convert.ToChar(10), Environment.NewLine).Replace(Convert.ToChar(13) & Environment.NewLine, Environment.NewLine)
+						.ResultText &= oraEx.Message.Replace(Convert.ToChar(10), Environment.NewLine).Replace(Convert.ToChar(13) & Environment.NewLine, Environment.NewLine)
 					End With
 				Catch ex As Exception
-					LogException(ex, "")
+					Common.ShowError(ex, "")
 				Finally
 					Try
 						' Placed in Finally so the profiler is stopped even when the block raised
@@ -175,29 +175,29 @@ Friend Class frmExecute
 						.CommandType = CommandType.StoredProcedure
 						.ExecuteNonQuery()
 					Catch ex As Exception
-						LogException(ex, "")
+						Common.ShowError(ex, "")
 					Finally
 						Try
 							.CommandType = CommandType.Text
-							' With RollbackExecution, the block's changes are undone and a new
+							' With AppGlobals.EnableOption2, the block's changes are undone and a new
 							' transaction is opened at once. The anonymous block's source is saved
 							' only on this path, under the run number and a fixed timestamp.
-							If RollbackExecution Then
+							If AppGlobals.EnableOption2 Then
 								.Transaction.Rollback()
-								.Transaction = cn.BeginTransaction
+								.Transaction = Common.Conn.BeginTransaction
 								If objParameters(2) = True Then
 									SaveSource("<anonymous>", "<anonymous>", "1900/01/01:00:00:00", lngRunNumber)
 								End If
 							End If
 							' If the environment cannot be loaded, profiling is switched off both
 							' on the menu and on the toolbar.
-							If Not LoadEnvironments(False) Then
+							If Not Common.CheckLicense(False) Then
 								mnuExecuteProfiler.Enabled = False
 								toolExecuteProfiler.Enabled = False
 								MessageBox.Show(Encoding.Unicode.GetString(bytesProfilerMessage), Encoding.Unicode.GetString(bytesProfilerTitle), MessageBoxButtons.OK, MessageBoxIcon.Information)
 							End If
 						Catch ex As Exception
-							LogException(ex, "")
+							Common.ShowError(ex, "")
 						Finally
 							' Order matters: the buffered output is read first. LoadProcedures
 							' then calls LoadUnits, which removes every result tab but the first.
@@ -206,7 +206,7 @@ Friend Class frmExecute
 							GetOutputBuffer(tabpOutput)
 							LoadProcedures(lngRunNumber, CBool(objParameters(2)))
 							' Recorded only after the DBMS_OUTPUT text has been put in front.
-							tabpOutput.intResultLength = tabpOutput.strResult.Length
+							tabpOutput.ResultSelectionStart = tabpOutput.ResultText.Length
 							tabResults.TabPages.Add(tabpOutput)
 							.CommandType = CommandType.Text
 						End Try
@@ -225,9 +225,9 @@ Friend Class frmExecute
     ''' DBMS_OUTPUT のバッファを取得し、結果タブの先頭に追加します。
     ''' </summary>
     ''' <param name="tabpResult">取得した出力を追加する先</param>
-	Private Sub GetOutputBuffer(ByVal tabpResult As OutputTabPage)
+	Private Sub GetOutputBuffer(ByVal tabpResult As ResultTabPage)
         Dim strOutput As String = ""
-        Dim buffer_cmd As OracleCommand = cmdExecute
+        Dim buffer_cmd As OracleCommand = Common.Cmd
         Try
             buffer_cmd.CommandText = "dbms_output.get_line"
             ' Each call returns one line of at most 255 characters.
@@ -244,15 +244,15 @@ Friend Class frmExecute
                 strOutput &= buffer_cmd.Parameters("line").Value.Replace(Convert.ToChar(10), Environment.NewLine).Replace(Convert.ToChar(13) & Environment.NewLine, Environment.NewLine) & Environment.NewLine
             Loop
         Catch ex As Exception
-            LogException(ex, "")
+            Common.ShowError(ex, "")
         Finally
             ' The parameters are cleared even on error, so the next command on the shared
-            ' cmdExecute starts with none.
+            ' Common.Cmd starts with none.
             buffer_cmd.Parameters.Clear()
             buffer_cmd.CommandType = CommandType.Text
         End Try
         ' The output goes in front of any error text already in the tab.
-        tabpResult.strResult = strOutput & tabpResult.strResult
+        tabpResult.ResultText = strOutput & tabpResult.ResultText
         buffer_cmd = Nothing
 	End Sub
 
@@ -263,7 +263,7 @@ Friend Class frmExecute
 		With Me.dsTableStyleRuns
 			.RowHeaderWidth = 17
 			.MappingName = "runs"
-			.SelectionBackColor = colorSelection
+			.SelectionBackColor = Common.SelectionColor
 			.SelectionForeColor = Color.Black
 		End With
 		With Me.dataMasterRun.Columns
@@ -287,7 +287,7 @@ Friend Class frmExecute
 			.MappingName = "runid"
 		End With
 
-		Dim RunDateTime As New GridTextColumn
+		Dim RunDateTime As New TextColumn
 		With RunDateTime
 			.MappingName = "run_date"
 			.HeaderText = "実行日時"
@@ -296,27 +296,27 @@ Friend Class frmExecute
             .Format = "yyyy/MM/dd HH:mm:ss"
 		End With
 
-		Dim RunComment As New GridTextColumn
+		Dim RunComment As New TextColumn
 		With RunComment
 			.MappingName = "run_comment"
 			.HeaderText = "コメント"
 		End With
 
-		Dim RunOwner As New GridTextColumn
+		Dim RunOwner As New TextColumn
 		With RunOwner
 			.MappingName = "run_owner"
 			.HeaderText = "実行ユーザー"
 		End With
 
-		Dim RunTotalTime As New GridNumberColumn
+		Dim RunTotalTime As New NumberColumn
 		With RunTotalTime
 			.MappingName = "run_total_time"
 			.HeaderText = "実行時間(milli sec)"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("実行時間(milli sec)", datagridRuns.Font).Width) + 16)
-			.Format = "N" & NumberOfDecimalPlaces
+			.Format = "N" & AppGlobals.VersionText
 		End With
 
-		Dim RunComment1 As New GridTextColumn
+		Dim RunComment1 As New TextColumn
 		With RunComment1
 			.MappingName = "run_comment1"
 			.HeaderText = "備考"
@@ -345,8 +345,8 @@ Friend Class frmExecute
 	Private Sub LoadRunsList()
 		Dim sqlwRunsProc As String = "/sqls/runs/sql"
 
-		cmdExecute.CommandText = GetSQL(sqlwRunsProc)
-		Me.mdataReader = cmdExecute.ExecuteReader
+		Common.Cmd.CommandText = Common.GetSql(sqlwRunsProc)
+		Me.mdataReader = Common.Cmd.ExecuteReader
 		' Old rows are dropped so that a refresh never duplicates runs.
 		Me.dataMasterRun.Clear()
 		Dim drRun As DataRow
@@ -357,12 +357,12 @@ Friend Class frmExecute
 				drRun.Item("run_date") = .Item("run_date")
 				drRun.Item("run_comment") = .Item("run_comment")
 				drRun.Item("run_owner") = .Item("run_owner")
-				' Stored times are divided by TimeUnitDivisor to match the milliseconds header.
-				drRun.Item("run_total_time") = .Item("run_total_time") / TimeUnitDivisor
+				' Stored times are divided by AppGlobals.SizeLimit to match the milliseconds header.
+				drRun.Item("run_total_time") = .Item("run_total_time") / AppGlobals.SizeLimit
 				drRun.Item("run_comment1") = .Item("run_comment1")
 				Me.dataMasterRun.Rows.Add(drRun)
 			End While
-			' The reader is closed here because cmdExecute is used again right after.
+			' The reader is closed here because Common.Cmd is used again right after.
 			.Close()
 			.Dispose()
 		End With
@@ -399,7 +399,7 @@ Friend Class frmExecute
 		With Me.dsTableStyleUnits
 			.RowHeaderWidth = 17
 			.MappingName = "units"
-			.SelectionBackColor = colorSelection
+			.SelectionBackColor = Common.SelectionColor
 			.SelectionForeColor = Color.Black
 		End With
         With Me.dataMasterUnit.Columns
@@ -417,45 +417,45 @@ Friend Class frmExecute
 
 		' Hidden at width 0. It must stay the first column because DatagridDetail_MouseDoubleClick
 		' reads column 0.
-		Dim UnitTabIndex As New GridNumberColumn
+		Dim UnitTabIndex As New NumberColumn
 		With UnitTabIndex
 			.MappingName = "tab_index"
 			.Width = 0
 		End With
 
-		Dim UnitNumber As New GridNumberColumn
+		Dim UnitNumber As New NumberColumn
 		With UnitNumber
 			.MappingName = "unit_number"
 			.Width = 0
 		End With
 
-		Dim UnityOwner As New GridTextColumn
+		Dim UnityOwner As New TextColumn
 		With UnityOwner
 			.MappingName = "unit_owner"
 			.HeaderText = "所有者"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("<anonymous>", datagridUnits.Font).Width)) + 2
 		End With
 
-        Dim UnitName As New GridTextColumn
+        Dim UnitName As New TextColumn
         With UnitName
             .MappingName = "unit_name"
             .HeaderText = "ユニット"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("999999999999999", datagridUnits.Font).Width)) + 2
         End With
 
-		Dim UnitType As New GridTextColumn
+		Dim UnitType As New TextColumn
 		With UnitType
 			.MappingName = "unit_type"
             .HeaderText = "タイプ"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("ANONYMOUS BLOCK", datagridUnits.Font).Width)) + 2
 		End With
 
-		Dim UnitTotalTime As New GridNumberColumn()
+		Dim UnitTotalTime As New NumberColumn()
 		With UnitTotalTime
 			.MappingName = "total_time"
 			.HeaderText = "実行時間(milli sec)"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("実行時間(milli sec)", datagridUnits.Font).Width)) + 16
-			.Format = "N" & NumberOfDecimalPlaces
+			.Format = "N" & AppGlobals.VersionText
 		End With
 
         With Me.dsTableStyleUnits.GridColumnStyles
@@ -483,9 +483,9 @@ Friend Class frmExecute
 
 	Private Sub LoadProcedures(ByVal lngCurrent As Long, Optional ByVal blnSaveSource As Boolean = False)
 		Dim sqlwProcedure As String = "/sqls/units/sql"
-        cmdExecute.CommandText = GetSQL(sqlwProcedure)
+        Common.Cmd.CommandText = Common.GetSql(sqlwProcedure)
 		Try
-            With cmdExecute
+            With Common.Cmd
                 .Parameters.Add("rid", OracleType.Number).Value = lngCurrent
                 Me.mdataReader = .ExecuteReader
                 ' The parameters are cleared once the reader is open, so the per-unit parameter
@@ -497,8 +497,8 @@ Friend Class frmExecute
 			' in tab_index start from 1 again.
 			Call LoadUnits()
 
-            sqlwProcedure = GetSQL("/sqls/data/saved/sql")
-            Dim sqlwAdhoc As String = GetSQL("/sqls/data/adhoc/sql")
+            sqlwProcedure = Common.GetSql("/sqls/data/saved/sql")
+            Dim sqlwAdhoc As String = Common.GetSql("/sqls/data/adhoc/sql")
             With Me.mdataReader
                 While .Read
                     Dim UnitNumber As Integer = CType(.Item("unit_number"), Integer)
@@ -509,7 +509,7 @@ Friend Class frmExecute
                         ' given.
                         Call SaveSource(UnitOwner, UnitName, CType(.Item("unit_timestamp"), String))
                     End If
-                    With cmdExecute.Parameters
+                    With Common.Cmd.Parameters
                         .Clear()
                         .Add("rid", OracleType.Number).Value = lngCurrent
                         .Add("uno", OracleType.Number)
@@ -519,11 +519,11 @@ Friend Class frmExecute
                             .Add("owner", OracleType.VarChar)
                             .Add("name", OracleType.VarChar)
                             .Add("bug4044091", OracleType.Number)
-                            If Bug4044091 Then
+                            If AppGlobals.EnableOption1 Then
                                 ' -1 when Bug4044091 is set, 0 otherwise.
-                                cmdExecute.Parameters("bug4044091").Value = -1
+                                Common.Cmd.Parameters("bug4044091").Value = -1
                             Else
-                                cmdExecute.Parameters("bug4044091").Value = 0
+                                Common.Cmd.Parameters("bug4044091").Value = 0
                             End If
                         End If
                     End With
@@ -533,17 +533,17 @@ Friend Class frmExecute
                     selectedru.Item("unit_owner") = UnitOwner
                     selectedru.Item("unit_name") = UnitName
                     selectedru.Item("unit_type") = .Item("unit_type")
-                    selectedru.Item("total_time") = .Item("total_time") / TimeUnitDivisor
+                    selectedru.Item("total_time") = .Item("total_time") / AppGlobals.SizeLimit
                     ' Stores 0 when no page was added, otherwise the 1-based tab position.
                     selectedru.Item("tab_index") = Me.AddDetailedResultPage(sqlwProcedure, sqlwAdhoc, UnitNumber, UnitOwner, UnitName, CType(.Item("unit_timestamp"), String))
                     Me.dataMasterUnit.Rows.Add(selectedru)
                 End While
             End With
         Catch ex As Exception
-            LogException(ex, "")
+            Common.ShowError(ex, "")
         Finally
             Me.mdataReader = Nothing
-            cmdExecute.Parameters.Clear()
+            Common.Cmd.Parameters.Clear()
         End Try
     End Sub
 
@@ -557,7 +557,7 @@ Friend Class frmExecute
 	Private Sub SaveSource(ByVal strOwner As String, ByVal strName As String, ByVal strTimeStamp As String, Optional ByVal lngRunNumber As Long = -1)
         ' Runs for stored units, or for an anonymous block only when a run number is given.
         If strOwner <> "<anonymous>" Or lngRunNumber >= 0 Then
-            With cmdExecute
+            With Common.Cmd
                 Try
                     .Parameters.Clear()
                     .CommandType = CommandType.Text
@@ -566,7 +566,7 @@ Friend Class frmExecute
 
                     If lngRunNumber >= 0 Then
                         Dim sqlAnonymousBlock As String = "/sqls/savesource/anonymous/sql"
-                        .CommandText = GetSQL(sqlAnonymousBlock)
+                        .CommandText = Common.GetSql(sqlAnonymousBlock)
                         .Parameters.Add("runid", OracleType.Number).Value = lngRunNumber
                         .Parameters.Add("unit_type", OracleType.VarChar).Value = "ANONYMOUS BLOCK"
                         .Parameters.Add("unit_timestamp", OracleType.VarChar).Value = strTimeStamp
@@ -580,21 +580,21 @@ Friend Class frmExecute
                         Next lngLineNumber
                     Else
                         Dim sqlStoredProcedure As String = "/sqls/savesource/stored/sql"
-                        .CommandText = GetSQL(sqlStoredProcedure)
+                        .CommandText = Common.GetSql(sqlStoredProcedure)
                         .ExecuteNonQuery()
                     End If
                     ' Commit applies everything pending on the shared transaction, not only these
                     ' inserts. A new transaction is opened right after.
                     .Transaction.Commit()
-                    .Transaction = cn.BeginTransaction
+                    .Transaction = Common.Conn.BeginTransaction
                 Catch oraEx As OracleException
                     ' On an Oracle error the work is rolled back and a fresh transaction is
                     ' opened. Other exceptions are only logged, and the current transaction is
                     ' kept.
                     .Transaction.Rollback()
-                    .Transaction = cn.BeginTransaction
+                    .Transaction = Common.Conn.BeginTransaction
                 Catch ex As Exception
-                    LogException(ex, "")
+                    Common.ShowError(ex, "")
                 Finally
                     .Parameters.Clear()
                     Me.mdataReader = Nothing
@@ -611,10 +611,10 @@ Friend Class frmExecute
         ' Detail pages are built only for stored units or for unit number 2. A page that fails to
         ' read is disposed and 0 is returned.
         If strUnitOwner <> "<anonymous>" Or intUnitNumber = 2 Then
-            Dim tabpResult As New ResultTabPage(strSQL, strSQLadhoc, intUnitNumber, strUnitOwner, strUnitName, strUnitTimeStamp)
-            If CBool(tabpResult.strReadingSucceed) Then
+            Dim tabpResult As New ProfilePage(strSQL, strSQLadhoc, intUnitNumber, strUnitOwner, strUnitName, strUnitTimeStamp)
+            If CBool(tabpResult.HasData) Then
                 Me.tabResults.TabPages.Add(tabpResult)
-                tabpResult.AddColumns()
+                tabpResult.ResizeTextColumn()
                 ' Count after adding is the new tab's index plus 1. The units tab occupies index
                 ' 0.
                 Return Me.tabResults.TabPages.Count			'タブの数(タブのインデックス(+1))を返します。
@@ -638,14 +638,14 @@ Friend Class frmExecute
 	End Sub
 
 	Private Sub mnuToolOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		Dim Options As New frmOptions
+		Dim Options As New frmOption
 		If Options.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' Columns are found by mapping name, so the new decimal places apply to both time
             ' columns at once.
             Dim numerical As DataGridTextBoxColumn = CType(datagridRuns.TableStyles.Item(0).GridColumnStyles.Item("run_total_time"), DataGridTextBoxColumn)
-            numerical.Format = "N" & NumberOfDecimalPlaces
+            numerical.Format = "N" & AppGlobals.VersionText
             numerical = CType(datagridUnits.TableStyles.Item(0).GridColumnStyles.Item("total_time"), DataGridTextBoxColumn)
-            numerical.Format = "N" & NumberOfDecimalPlaces
+            numerical.Format = "N" & AppGlobals.VersionText
 			Call ApplyCurrentFont()
 		End If
 	End Sub
@@ -661,23 +661,23 @@ Friend Class frmExecute
         Dim xpNavigator As XPathNavigator
         Dim xpNodeIterator As XPathNodeIterator
 		Try
-			If LoadEnvironments(False) Then
-                xmlOptions = New XPathDocument(OptionXmlFileName)
+			If Common.CheckLicense(False) Then
+                xmlOptions = New XPathDocument(AppGlobals.OptionFileName)
                 xpNavigator = xmlOptions.CreateNavigator
                 xpNodeIterator = xpNavigator.Select("/options/TabString")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    TabWidth = CType(xpNodeIterator.Current.Value, Integer)
+                    AppGlobals.DisplayCount = CType(xpNodeIterator.Current.Value, Integer)
                 End If
                 xpNodeIterator = xpNavigator.Select("/options/DecimalPlaces")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    NumberOfDecimalPlaces = xpNodeIterator.Current.Value
+                    AppGlobals.VersionText = xpNodeIterator.Current.Value
                 End If
                 xpNodeIterator = xpNavigator.Select("/options/OutputBuffer")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    OutputBufferSize = CType(xpNodeIterator.Current.Value, Integer)
+                    AppGlobals.IntervalMilliseconds = CType(xpNodeIterator.Current.Value, Integer)
                 End If
                 xpNodeIterator = xpNavigator.Select("/options/FontName")
                 If xpNodeIterator.Count > 0 Then
@@ -702,35 +702,35 @@ Friend Class frmExecute
                 xpNodeIterator = xpNavigator.Select("/options/SaveSource")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    SourceCodeSaved = CType(xpNodeIterator.Current.Value, Boolean)
+                    AppGlobals.EnableOption3 = CType(xpNodeIterator.Current.Value, Boolean)
                 End If
             Else
                 ' Without an environment, only the decimal places are reset. The fonts keep their
                 ' current values.
-                NumberOfDecimalPlaces = "2"
+                AppGlobals.VersionText = "2"
             End If
         Catch ex As FileNotFoundException
             ' A missing options file is expected and is not logged. Any other missing file is
             ' logged.
-            If Not ex.FileName.EndsWith("\" & OptionXmlFileName) Then
-                Call LogException(ex, "")
+            If Not ex.FileName.EndsWith(Path.DirectorySeparatorChar & AppGlobals.OptionFileName) Then
+                Call Common.ShowError(ex, "")
             End If
         Catch ex As Exception
-            Call LogException(ex, "")
+            Call Common.ShowError(ex, "")
         Finally
             xpNodeIterator = Nothing
             xpNavigator = Nothing
             xmlOptions = Nothing
             ' Built in Finally, so valid fonts exist even when reading the options failed.
-            datagridRunComment = New System.Drawing.Font(sNameFrm, iSizeFrm)
-            procedureEditorFont = New System.Drawing.Font(sNamePRC, iSizePRC)
+            AppGlobals.PrimaryFont = New System.Drawing.Font(sNameFrm, iSizeFrm)
+            AppGlobals.SecondaryFont = New System.Drawing.Font(sNamePRC, iSizePRC)
         End Try
     End Sub
 
     Private Sub ApplyCurrentFont()
-        rtxtProcedure.Font = procedureEditorFont
-        datagridRuns.Font = datagridRunComment
-        datagridUnits.Font = datagridRunComment
+        rtxtProcedure.Font = AppGlobals.SecondaryFont
+        datagridRuns.Font = AppGlobals.PrimaryFont
+        datagridUnits.Font = AppGlobals.PrimaryFont
     End Sub
 
 #Region " TabClick "
@@ -753,8 +753,8 @@ Friend Class frmExecute
 	Private Sub ClearProfilerTable()
 		Me.Cursor = Cursors.WaitCursor
         ' The profiler tables are dropped and then created again, which removes every run.
-        Call ExecuteSQL("/sqls/proftab/drop/sql", "@id")
-        Call ExecuteSQL("/sqls/proftab/create/sql", "@id")
+        Call Common.ExecuteSqls("/sqls/proftab/drop/sql", "@id")
+        Call Common.ExecuteSqls("/sqls/proftab/create/sql", "@id")
 		' The runs list is reloaded only if it is showing. The result tabs are always cleared.
 		If Me.tabExecute.SelectedTab Is Me.tabpRuns Then
 			Call LoadRunsList()
@@ -764,7 +764,7 @@ Friend Class frmExecute
 	End Sub
 
 	Private Sub mnuHelpContents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Call ShowHelp(Me, "")
+        Call Common.ShowHelp(Me, "")
 	End Sub
 
 	Private Sub mnuEditUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -924,7 +924,7 @@ Friend Class frmExecute
 		If Me.tabExecute.SelectedTab.Tag = "tabpExecute" Then
 			' This only enables items. Disabling them is left to other code when the environment
 			' cannot be loaded.
-			If LoadEnvironments(False) Then
+			If Common.CheckLicense(False) Then
 				Me.mnuFileOpen.Enabled = True
 				Me.mnuFileSave.Enabled = True
 			End If
@@ -936,7 +936,7 @@ Friend Class frmExecute
 
 	Private Sub RestoreToolBarStatus()
 		' Profiler items are only switched on here. Switching them off happens in ProfileDatabase.
-		If LoadEnvironments(False) Then
+		If Common.CheckLicense(False) Then
             Me.toolExecuteOpen.Enabled = True
             Me.toolExecuteSave.Enabled = True
             Me.toolExecuteSaveResult.Enabled = True

@@ -49,7 +49,7 @@ Partial Friend Class frmLicense
             strName = txtName.Text.Trim()
             If strName <> "" Then
                 '登録者名をベースとした文字列を作ります
-                a = strName & L0.L11 & "Oracle"
+                a = strName & Common.LicenseSalt & "Oracle"
 
                 'ハッシュ化する
                 Dim hash() As Byte = (New MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(a))
@@ -74,16 +74,16 @@ Partial Friend Class frmLicense
                     message(7) = System.Environment.NewLine
                     m = String.Concat(message)
                     'ファイル作成
-                    fs1 = New FileStream(L0.l, FileMode.Create, FileAccess.Write)
+                    fs1 = New FileStream(Common.LicenseFile, FileMode.Create, FileAccess.Write)
 
                     'DESCryptoServiceProviderのインスタンスを作成
                     Dim desDecriptor As New DESCryptoServiceProvider()
                     'TripleDESCryptoServiceProviderのインスタンスを作成
                     Dim tdesDecriptor As New TripleDESCryptoServiceProvider()
-                    sw1 = New CryptoStream(fs1, tdesDecriptor.CreateDecryptor(L0.I11, L0.J11), CryptoStreamMode.Write)
+                    sw1 = New CryptoStream(fs1, tdesDecriptor.CreateDecryptor(Common.LicenseKey, Common.LicenseIV), CryptoStreamMode.Write)
                     sw1.Write(System.Text.Encoding.Unicode.GetBytes(m), 0, System.Text.Encoding.Unicode.GetBytes(m).Length)
 
-                    L0.M11 = strName
+                    Common.LicenseName = strName
                     mblnCancel = False
                     Return
                 Else

@@ -17,7 +17,7 @@ Friend Class frmLogin
         Dim intHight1, intHight2 As Integer
         With Me.GetType
             Dim rm As New System.Resources.ResourceManager("SQLShower.Common", .Assembly)
-            Me.Icon = CType(L0.c.GetObject("icon"), System.Drawing.Icon)
+            Me.Icon = CType(Common.ResManager.GetObject("icon"), System.Drawing.Icon)
         End With
         Me.Text = "Profile Shower for PL/SQL - Login"
         'エイリアスの読み込み
@@ -42,7 +42,7 @@ Friend Class frmLogin
         szMe.Height = Me.pnlButtons.Top + Me.pnlButtons.Height
         szMe.Width = Me.ClientSize.Width
         Me.ClientSize = szMe
-        If L0.C11(False) Then
+        If Common.CheckLicense(False) Then
             Me.cmdSave.Enabled = True
             Me.cmdDelete.Enabled = True
         Else
@@ -57,9 +57,9 @@ Friend Class frmLogin
     Private mbCloseCancel As Boolean
 
     ''' <summary>
-    ''' Clicking Login always closes the dialog because cmdLogin has DialogResult OK, so this flag
-    ''' is what keeps it open after a failed login. It is reset right after use, so the next close,
-    ''' such as Cancel, goes through.
+    ''' Set by a failed login. cmdLogin_Click closes the dialog with OK only while it is False, and
+    ''' resets it otherwise, so the next close, such as Cancel, goes through. (Mono raises Closing
+    ''' as soon as a button's DialogResult is set, before its Click, so cmdLogin carries none.)
     ''' </summary>
     Private Sub frmLogin_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         e.Cancel = Me.mbCloseCancel
@@ -118,12 +118,12 @@ Friend Class frmLogin
 
             If strMessage.Length = 0 Then
                 mbCloseCancel = False
-                L0.h = New OracleConnection(strConstring)
-                L0.h.Open()
-                L0.i = New OracleCommand
+                Common.Conn = New OracleConnection(strConstring)
+                Common.Conn.Open()
+                Common.Cmd = New OracleCommand
 
-                With L0.i
-                    .Connection = L0.h
+                With Common.Cmd
+                    .Connection = Common.Conn
                     Try
                         profmajor = .Parameters.Add("major", OracleType.Int16)
                         profmajor.Direction = ParameterDirection.Output
@@ -137,11 +137,11 @@ Friend Class frmLogin
                         .Parameters.Clear()
 
                         ' For major 2 and minor 0 this gives "2.0".
-                        N0.C13 = CType(profmajor.Value & "." & profminor.Value, String)
+                        AppGlobals.DataPath = CType(profmajor.Value & "." & profminor.Value, String)
                         ' Keeps the text before the first space. If the version string has no
                         ' space, Substring throws and the general handler below keeps the dialog
                         ' open.
-                        L0.j = L0.h.ServerVersion.Substring(0, L0.h.ServerVersion.IndexOf(" "))
+                        Common.ServerVersion = Common.Conn.ServerVersion.Substring(0, Common.Conn.ServerVersion.IndexOf(" "))
 
                         '表の存在チェック
                         .CommandText = "select count(object_name) from all_objects where object_name in " & _
@@ -154,10 +154,10 @@ Friend Class frmLogin
                         ' This counts matching rows, not distinct names; an object found under
                         ' both PUBLIC and the login user counts twice.
                         If iCnt < 3 Then
-                            Dim diag As A0 = New A0("PLSQL_PROFILER_%テーブルが用意されていません。" & Environment.NewLine & "作成しますか？", "PLSQL_PROFILER_%テーブルがありません", "createtable.html", 1)
+                            Dim diag As frmMessageBoxWithHelp = New frmMessageBoxWithHelp("PLSQL_PROFILER_%テーブルが用意されていません。" & Environment.NewLine & "作成しますか？", "PLSQL_PROFILER_%テーブルがありません", "createtable.html", 1)
                             If diag.ShowDialog() = DialogResult.OK Then
                                 '表を作成
-                                L0.H11("/sqls/proftab/create/sql", "@id")
+                                Common.ExecuteSqls("/sqls/proftab/create/sql", "@id")
                             Else
                                 ' Returning inside the Try still runs the outer Finally, so the
                                 ' cursor is restored and the dialog stays open.
@@ -172,15 +172,15 @@ Friend Class frmLogin
 
                         iCnt = CType(.ExecuteScalar, Integer)
                         If iCnt = 0 Then
-                            Dim diag As A0 = New A0("ソース保存用テーブルが用意されていません。" & Environment.NewLine & "作成しますか？", "ソース保存用テーブルがありません", "createtable.html", 1)
+                            Dim diag As frmMessageBoxWithHelp = New frmMessageBoxWithHelp("ソース保存用テーブルが用意されていません。" & Environment.NewLine & "作成しますか？", "ソース保存用テーブルがありません", "createtable.html", 1)
                             If diag.ShowDialog = DialogResult.OK Then
                                 'ソース保存用表の作成
-                                L0.H11("/sqls/proftab/create/sql[@id>=1000]", "@id")
+                                Common.ExecuteSqls("/sqls/proftab/create/sql[@id>=1000]", "@id")
                             Else
                                 ' Declining the source table does not block login, unlike the
                                 ' profiler tables; only these two flags are cleared.
-                                N0.M13 = False
-                                N0.L13 = False
+                                AppGlobals.EnableOption4 = False
+                                AppGlobals.EnableOption3 = False
                             End If
                         End If
                     Catch Ex As OracleException
@@ -191,7 +191,7 @@ Friend Class frmLogin
                             ' naming DBMS_PROFILER.GET_VERSION gets the setup dialog.
                             If Ex.Message.IndexOf("DBMS_PROFILER.GET_VERSION", Ex.Message.IndexOf("PLS-00201")) > 0 Then
                                 '' メッセージのみ、プロシージャの利用手順を含めてる
-                                Dim diag As A0 = New A0("DBMS_PROFILERパッケージが用意されていません。" & Environment.NewLine & "profload.sqlを実行してDBMS_PROFILERパッケージを作成してください。", "DBMS_PROFILERパッケージがありません", "dbsetup.html", 0)
+                                Dim diag As frmMessageBoxWithHelp = New frmMessageBoxWithHelp("DBMS_PROFILERパッケージが用意されていません。" & Environment.NewLine & "profload.sqlを実行してDBMS_PROFILERパッケージを作成してください。", "DBMS_PROFILERパッケージがありません", "dbsetup.html", 0)
                                 diag.ShowDialog()
                             Else
                                 MessageBox.Show(Ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -226,6 +226,7 @@ Friend Class frmLogin
             mbCloseCancel = True
         Finally
             Me.Cursor = Cursors.Default
+            If mbCloseCancel Then mbCloseCancel = False Else Me.DialogResult = DialogResult.OK
         End Try
     End Sub
 
@@ -263,7 +264,7 @@ Friend Class frmLogin
         Catch ex As FileNotFoundException
             ' A missing svconfig.xml in the current directory is normal before the first save and
             ' is not reported.
-            If Not ex.FileName.EndsWith("\svconfig.xml") Then
+            If Not ex.FileName.EndsWith(Path.DirectorySeparatorChar & "svconfig.xml") Then
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
@@ -565,6 +566,6 @@ Friend Class frmLogin
     End Sub
 
     Private Sub frmLogin_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)
-        L0.G11(Me, "login.html")
+        Common.ShowHelp(Me, "login.html")
     End Sub
 End Class

@@ -65,7 +65,7 @@ Partial Friend Class frmMessageBoxWithHelp
     End Sub
 
     Private Sub ShowHelp()
-        L0.G11(Me, Me.mstrTopic)
+        Common.ShowHelp(Me, Me.mstrTopic)
     End Sub
 
     Private Sub frmMessageBoxWithHelp_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs)

@@ -7,28 +7,28 @@ Partial Friend Class frmOption
         'この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
 
-        ' OK starts disabled in the designer and is enabled only when L0.C11(False) returns True.
-        If L0.C11(False) Then
+        ' OK starts disabled in the designer and is enabled only when Common.CheckLicense(False) returns True.
+        If Common.CheckLicense(False) Then
             cmdOK.Enabled = True
         End If
 
         ' NumericUpDown throws if the value lies outside its designer range of 0 to 6.
-        nudDecimalPlaces.Value = CType(N0.F13, Integer)
+        nudDecimalPlaces.Value = CType(AppGlobals.VersionText, Integer)
         ' Oracle不具合対応
-        chkBug4044091.Checked = N0.I13
+        chkBug4044091.Checked = AppGlobals.EnableOption1
 
         ' フォント設定
-        m_font = N0.G13
+        m_font = AppGlobals.PrimaryFont
         ' Shown as name and point size, e.g. "MS UI Gothic, 9pt".
         txtFont.Text = m_font.Name & ", " & m_font.SizeInPoints & "pt"
-        m_plFont = N0.H13
+        m_plFont = AppGlobals.SecondaryFont
         txtPlFont.Text = m_plFont.Name & ", " & m_plFont.SizeInPoints & "pt"
 
         ' DBMS_OUTPUTのバッファサイズ
-        nudOutputBuffer.Value = CType(N0.K13, Decimal)
+        nudOutputBuffer.Value = CType(AppGlobals.IntervalMilliseconds, Decimal)
 
         ' 実行時のソースを保存する
-        chkSaveSource.Checked = N0.L13
+        chkSaveSource.Checked = AppGlobals.EnableOption3
     End Sub
 
     ' ファイル出力用フォント
@@ -54,7 +54,7 @@ Partial Friend Class frmOption
 
     ''' <summary>
     ''' Settings go into N0 before the file is written, so they apply for this session even if
-    ''' saving fails. Errors go to L0.E11 and the dialog closes either way.
+    ''' saving fails. Errors go to Common.ShowError and the dialog closes either way.
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, _
      ByVal e As System.EventArgs) Handles cmdOK.Click
@@ -66,23 +66,23 @@ Partial Friend Class frmOption
 
             ' 値を設定
             ' Oracle不具合対応
-            N0.I13 = chkBug4044091.Checked
+            AppGlobals.EnableOption1 = chkBug4044091.Checked
             ' 小数部の桁数
-            N0.F13 = CType(nudDecimalPlaces.Value, String)
+            AppGlobals.VersionText = CType(nudDecimalPlaces.Value, String)
             ' ファイル出力用フォント
-            N0.G13 = Me.m_font
+            AppGlobals.PrimaryFont = Me.m_font
             ' PL/SQL編集用フォント
-            N0.H13 = Me.m_plFont
+            AppGlobals.SecondaryFont = Me.m_plFont
             ' DBMS_OUTPUTのバッファサイズ
-            N0.K13 = CType(CType(nudOutputBuffer.Value, String), Integer)
+            AppGlobals.IntervalMilliseconds = CType(CType(nudOutputBuffer.Value, String), Integer)
             ' 実行時のソースを保存する
-            N0.L13 = chkSaveSource.Checked
+            AppGlobals.EnableOption3 = chkSaveSource.Checked
 
             ' The Finally block writes the elements after either load branch. RemoveAll drops
             ' every existing child and attribute, so the file ends up holding only the elements
             ' written below.
             Try
-                xmldoc.Load(N0.D13)
+                xmldoc.Load(AppGlobals.OptionFileName)
                 root = xmldoc.DocumentElement
                 root.RemoveAll()
             Catch ex As IO.FileNotFoundException
@@ -92,16 +92,16 @@ Partial Friend Class frmOption
                 root = xmldoc.DocumentElement
             Catch ex As Exception
                 ' 不明なエラー
-                L0.E11(ex, "")
+                Common.ShowError(ex, "")
             Finally
                 Dim elem As System.Xml.XmlElement
 
                 elem = xmldoc.CreateElement("OutputBuffer")
                 ' The buffer size ranges from 0 to 1,000,000 in steps of 2000.
-                elem.InnerText = CType(N0.K13, String)
+                elem.InnerText = CType(AppGlobals.IntervalMilliseconds, String)
                 root.AppendChild(elem)
                 elem = xmldoc.CreateElement("DecimalPlaces")
-                elem.InnerText = N0.F13
+                elem.InnerText = AppGlobals.VersionText
                 root.AppendChild(elem)
                 elem = xmldoc.CreateElement("FontName")
                 elem.InnerText = m_font.Name
@@ -120,16 +120,16 @@ Partial Friend Class frmOption
                 ' Written as "True" or "False".
                 elem.InnerText = CType(chkSaveSource.Checked, String)
 
-                xmldoc.Save(N0.D13)
+                xmldoc.Save(AppGlobals.OptionFileName)
             End Try
-            If Not (N0.G13.Equals(m_font)) Then
-                N0.G13 = m_font
+            If Not (AppGlobals.PrimaryFont.Equals(m_font)) Then
+                AppGlobals.PrimaryFont = m_font
             End If
-            If Not (N0.H13.Equals(m_plFont)) Then
-                N0.H13 = m_plFont
+            If Not (AppGlobals.SecondaryFont.Equals(m_plFont)) Then
+                AppGlobals.SecondaryFont = m_plFont
             End If
         Catch ex As Exception
-            L0.E11(ex, "")
+            Common.ShowError(ex, "")
         End Try
 
         Me.Close()
@@ -153,7 +153,7 @@ Partial Friend Class frmOption
     Private Sub frmOption_Help(ByVal sender As Object, _
      ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
 
-        L0.G11(Me, "option.html")
+        Common.ShowHelp(Me, "option.html")
 
     End Sub
 
