@@ -47,7 +47,6 @@ Partial Friend Class frmLicense
         ' cmdOK
         ' 
         Me.cmdOK.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right)
-        Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdOK.Location = New System.Drawing.Point(224, 72)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.TabIndex = 2

@@ -104,6 +104,7 @@ Partial Friend Class frmLicense
             mblnCancel = True
             Return
         Finally
+            If mblnCancel Then mblnCancel = False Else Me.DialogResult = DialogResult.OK
             Try
                 sw1.Close()
             Catch ex As System.Exception

@@ -17,9 +17,9 @@ Friend Class frmRunName
     End Sub
 
     ''' <summary>
-    ''' cmdOK has DialogResult OK, so every click also closes the form. An empty trimmed comment
-    ''' sets cancelClosing to keep the dialog open. Tag gets the comment, notes and save-source flag
-    ''' only on success.
+    ''' An empty trimmed comment keeps the dialog open; otherwise the click closes it with OK. (Mono
+    ''' raises Closing as soon as a button's DialogResult is set, before its Click, so cmdOK carries
+    ''' none.) Tag gets the comment, notes and save-source flag only on success.
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Dim buf(2) As Object
@@ -40,6 +40,7 @@ Friend Class frmRunName
             buf(2) = Me.chkSaveSource.Checked
             Me.Tag = buf
         End If
+        If Me.cancelClosing Then Me.cancelClosing = False Else Me.DialogResult = DialogResult.OK
     End Sub
 
     Private cancelClosing As Boolean = False

@@ -11,6 +11,7 @@ Friend Module Ui
     Private deadline As DateTime
     Private quietTicks As Integer
     Private timedOut As Boolean
+    Private failure As Exception
 
     Friend Sub [On](Of T As Form)(ByVal act As Action(Of T))
         steps.Enqueue(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))( _
@@ -68,6 +69,7 @@ Friend Module Ui
     Friend Sub Run(ByVal job As Action, Optional ByVal seconds As Integer = 30)
         deadline = DateTime.Now.AddSeconds(seconds)
         timedOut = False
+        failure = Nothing
         ticker = New Timer With {.Interval = 100}
         ticker.Start()
         Try
@@ -76,6 +78,7 @@ Friend Module Ui
             ticker.Stop()
             Dim left As Integer = steps.Count
             steps.Clear()
+            If failure IsNot Nothing Then Throw New Exception("a step failed", failure)
             Assert.That(timedOut, Iz.False, "a window was left waiting")
             Assert.That(left, Iz.EqualTo(0), "steps not reached")
         End Try
@@ -108,7 +111,13 @@ Friend Module Ui
         If steps.Count > 0 AndAlso steps.Peek().Key(top) Then
             Dim act As Action(Of Form) = steps.Dequeue().Value
             quietTicks = 3
-            top.BeginInvoke(New MethodInvoker(Sub() act(top)))
+            top.BeginInvoke(New MethodInvoker(Sub()
+                                                  Try
+                                                      act(top)
+                                                  Catch ex As Exception
+                                                      If failure Is Nothing Then failure = ex
+                                                  End Try
+                                              End Sub))
         End If
     End Sub
 End Module
