@@ -302,6 +302,9 @@ Class ProfilePage : Inherits TabPage
     End Sub
 
     Friend Sub ResizeTextColumn()
+        ' Called once the page is on the form: bound again here, since Mono's DataGrid leaves a source
+        ' set before it had a BindingContext unbound.
+        dgData.DataSource = dtData
         ' The text column takes the width left over after the other columns and a 24 px allowance,
         ' but never less than twice its current width. For example, an 800 px client with a 17 px
         ' header and 500 px of other columns gives 259 px.

@@ -335,8 +335,9 @@ Friend Class frmExecute
 		' the id from there.
 		RunID.Width = 0
 		With RunComment
-			' Doubles whatever width the comment column has at this point.
-			.Width = CType(.Width * 2, Integer)
+			' Doubles the comment column's width, the table style's preferred width while it has none
+			' of its own (Mono leaves -1 there, which doubled would hide the column).
+			.Width = CType(If(.Width < 0, dsTableStyleRuns.PreferredColumnWidth, .Width) * 2, Integer)
 		End With
 
 		datagridRuns.TableStyles.Add(dsTableStyleRuns)
@@ -347,7 +348,9 @@ Friend Class frmExecute
 
 		Common.Cmd.CommandText = Common.GetSql(sqlwRunsProc)
 		Me.mdataReader = Common.Cmd.ExecuteReader
-		' Old rows are dropped so that a refresh never duplicates runs.
+		' Old rows are dropped so that a refresh never duplicates runs. The grid is unbound while the
+		' table fills: Mono's DataGrid fails on the first row added to a bound, empty table.
+		datagridRuns.DataSource = Nothing
 		Me.dataMasterRun.Clear()
 		Dim drRun As DataRow
 		With Me.mdataReader
@@ -366,6 +369,7 @@ Friend Class frmExecute
 			.Close()
 			.Dispose()
 		End With
+		datagridRuns.DataSource = dataMasterRun
 	End Sub
 
 	Private Sub DatagridRuns_MouseDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -494,7 +498,9 @@ Friend Class frmExecute
             End With
 
 			' Old detail tabs are removed before the new ones are added, so the tab indexes stored
-			' in tab_index start from 1 again.
+			' in tab_index start from 1 again. The grid is unbound while the table fills, as in
+			' LoadRunsList.
+			datagridUnits.DataSource = Nothing
 			Call LoadUnits()
 
             sqlwProcedure = Common.GetSql("/sqls/data/saved/sql")
@@ -544,6 +550,7 @@ Friend Class frmExecute
         Finally
             Me.mdataReader = Nothing
             Common.Cmd.Parameters.Clear()
+            datagridUnits.DataSource = Me.dataMasterUnit
         End Try
     End Sub
 

@@ -11,6 +11,10 @@ Public MustInherit Class InFolder
         Directory.CreateDirectory(Folder)
         Environment.CurrentDirectory = Folder
         Environment.SetEnvironmentVariable("ORACLE_STANDIN_DIR", Folder)
+        ' Settings that a test's login or options may have changed for the whole process.
+        AppGlobals.EnableOption3 = True
+        AppGlobals.EnableOption4 = True
+        AppGlobals.VersionText = "2"
     End Sub
 End Class
 

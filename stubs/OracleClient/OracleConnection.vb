@@ -50,15 +50,20 @@ Namespace System.Data.OracleClient
 
     Public NotInheritable Class OracleConnection
         Private Shared ReadOnly Catalogue() As String = { _
-                "create table if not exists all_objects (owner varchar2(128), object_name varchar2(128), object_type varchar2(23), timestamp varchar2(19))", _
-                "create table if not exists all_source (owner varchar2(128), name varchar2(128), type varchar2(12), line number, text varchar2(4000))", _
-                "create table if not exists v$version (banner varchar2(80))", _
-                "insert into v$version select 'Oracle Database stand-in Release 10.2.0.1.0 - on SQLite ' || sqlite_version() where not exists (select 1 from v$version)", _
-                "create table if not exists dual (dummy varchar2(1))", _
-                "insert into dual select 'X' where not exists (select 1 from dual)"}
+                "create table all_objects (owner varchar2(128), object_name varchar2(128), object_type varchar2(23), timestamp varchar2(19))", _
+                "create table all_source (owner varchar2(128), name varchar2(128), type varchar2(12), line number, text varchar2(4000))", _
+                "create table v$version (banner varchar2(80))", _
+                "insert into v$version select 'Oracle Database stand-in Release 10.2.0.1.0 - on SQLite ' || sqlite_version()", _
+                "create table dual (dummy varchar2(1))", _
+                "insert into dual values ('X')"}
 
         Private ReadOnly connectionString As String
         Private db As SqliteConnection
+        Private inTransaction As Boolean
+        ''' <summary>
+        ''' The SQLite transaction under an open OracleTransaction, begun by its first write, so that
+        ''' reads before it see what other sessions commit, as in Oracle.
+        ''' </summary>
         Private tx As SqliteTransaction
         ''' <summary>Writes that outlast a rollback (the profiler's), replayed after one.</summary>
         Private ReadOnly keptWrites As New List(Of KeyValuePair(Of String, Dictionary(Of String, Object)))
@@ -110,30 +115,41 @@ Namespace System.Data.OracleClient
             End If
             Dim folder As String = Environment.GetEnvironmentVariable("ORACLE_STANDIN_DIR")
             If String.IsNullOrEmpty(folder) Then folder = Directory.GetCurrentDirectory
-            db = New SqliteConnection("Data Source=" & Path.Combine(folder, source & ".db"))
+            ' Write-ahead logging, so that readers do not block a writer in another session, as in Oracle.
+            db = New SqliteConnection("Data Source=" & Path.Combine(folder, source & ".db") & ";Journal Mode=WAL")
             db.Open()
-            For Each sql As String In Catalogue
+            Dim fresh As Boolean = CLng(Query("select count(*) from sqlite_master where name = 'all_objects'", _
+                    CType(Nothing, Dictionary(Of String, Object))).FirstValue) = 0
+            For Each sql As String In If(fresh, Catalogue, New String() {})
                 Run(sql, Nothing)
             Next
         End Sub
 
         Public Sub Close()
             If db Is Nothing Then Return
-            If tx IsNot Nothing Then EndTransaction(False)
+            If inTransaction Then EndTransaction(False)
             db.Close()
             db = Nothing
         End Sub
 
         Public Function BeginTransaction() As OracleTransaction
-            If tx IsNot Nothing Then Throw New InvalidOperationException("OracleConnection does not support parallel transactions.")
-            tx = db.BeginTransaction
+            If inTransaction Then Throw New InvalidOperationException("OracleConnection does not support parallel transactions.")
+            inTransaction = True
             Return New OracleTransaction(Me)
         End Function
 
         Friend Sub EndTransaction(ByVal commit As Boolean)
-            If tx Is Nothing Then Throw New InvalidOperationException("This OracleTransaction has completed; it is no longer usable.")
-            If commit Then tx.Commit() Else tx.Rollback()
-            tx = Nothing
+            If Not inTransaction Then Throw New InvalidOperationException("This OracleTransaction has completed; it is no longer usable.")
+            inTransaction = False
+            Finish(commit)
+        End Sub
+
+        ''' <summary>Ends the SQLite transaction, if a write began one; a rollback replays the kept writes.</summary>
+        Private Sub Finish(ByVal commit As Boolean)
+            If tx IsNot Nothing Then
+                If commit Then tx.Commit() Else tx.Rollback()
+                tx = Nothing
+            End If
             If Not commit Then
                 For Each write As KeyValuePair(Of String, Dictionary(Of String, Object)) In keptWrites
                     Run(write.Key, write.Value)
@@ -145,7 +161,7 @@ Namespace System.Data.OracleClient
         ''' <summary>A write of the database's own that a later rollback keeps.</summary>
         Friend Sub Autonomous(ByVal sql As String, ByVal binds As Dictionary(Of String, Object))
             Run(sql, binds)
-            If tx IsNot Nothing Then keptWrites.Add(New KeyValuePair(Of String, Dictionary(Of String, Object))(sql, binds))
+            If inTransaction Then keptWrites.Add(New KeyValuePair(Of String, Dictionary(Of String, Object))(sql, binds))
         End Sub
 
         ''' <summary>A statement of CommandType.Text: a PL/SQL block or unit, DDL, or plain SQL.</summary>
@@ -157,12 +173,11 @@ Namespace System.Data.OracleClient
             Dim definition As Match = Regex.Match(sql, "^\s*(create|drop|alter|truncate)\b", RegexOptions.IgnoreCase)
             If Not definition.Success Then Return Run(sql, Binds(parameters))
             ' DDL commits before and after, as in Oracle.
-            Dim open As Boolean = tx IsNot Nothing
-            If open Then EndTransaction(True)
+            Finish(True)
             Try
                 Ddl(sql)
             Finally
-                If open Then tx = db.BeginTransaction
+                Finish(True)
             End Try
             Return 0
         End Function
@@ -193,6 +208,7 @@ Namespace System.Data.OracleClient
 
         Friend Function Run(ByVal sql As String, ByVal binds As Dictionary(Of String, Object)) As Integer
             Try
+                If inTransaction AndAlso tx Is Nothing Then tx = db.BeginTransaction
                 Using command As SqliteCommand = Prepare(sql, binds)
                     Return command.ExecuteNonQuery
                 End Using
