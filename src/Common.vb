@@ -330,6 +330,20 @@ Class Common
                 strHelpTopic)
     End Sub
 
+    ''' <summary>
+    ''' Hands F1 on any control of the form to the form's help handler: Mono raises HelpRequested on
+    ''' the focused control alone, where Windows passes it on up to the form.
+    ''' </summary>
+    Friend Shared Sub RouteHelp(ByVal parent As Control, ByVal handler As HelpEventHandler)
+        For Each child As Control In parent.Controls
+            AddHandler child.HelpRequested, Sub(sender As Object, e As HelpEventArgs)
+                                                handler(sender, e)
+                                                e.Handled = True
+                                            End Sub
+            RouteHelp(child, handler)
+        Next
+    End Sub
+
     '
     '.xml形式ファイルからcmd.commandtextを読み込み、データベースを更新する
     '

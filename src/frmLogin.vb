@@ -49,6 +49,7 @@ Friend Class frmLogin
             Me.cmdSave.Enabled = False
             Me.cmdDelete.Enabled = False
         End If
+        Common.RouteHelp(Me, AddressOf frmLogin_HelpRequested)
     End Sub
 
     Private Const WIN_WIDTH As Integer = 512

@@ -10,7 +10,7 @@ Partial Friend Class frmMessageBoxWithHelp
 
         'この呼び出しは Windows フォーム デザイナで必要です。
         InitializeComponent()
-
+        Common.RouteHelp(Me, AddressOf frmMessageBoxWithHelp_HelpRequested)
     End Sub
 
     Friend Sub New(ByVal strMessage As String, ByVal strTitle As String, ByVal strTopic As String, ByVal intButtons As Integer)

@@ -29,6 +29,7 @@ Partial Friend Class frmOption
 
         ' 実行時のソースを保存する
         chkSaveSource.Checked = AppGlobals.EnableOption3
+        Common.RouteHelp(Me, AddressOf frmOption_Help)
     End Sub
 
     ' ファイル出力用フォント

@@ -14,6 +14,7 @@ Friend Class frmRunName
             Me.chkSaveSource.Checked = False
             Me.chkSaveSource.Enabled = False
         End If
+        Common.RouteHelp(Me, AddressOf frmRunName_HelpRequested)
     End Sub
 
     ''' <summary>
