@@ -247,6 +247,45 @@ Public Class LoginTests
         conn.Close()
     End Sub
 
+    <Test> Public Sub AliasesAreListedFilledAndCompletedAndSavedWithoutThePasswordOrDeleted()
+        StartTests.Licensed()
+        File.WriteAllText(Path.Combine(Folder, "svconfig.xml"), "<?xml version=""1.0""?><aliases>" & _
+                "<alias name=""dev01""><user>scott</user><hostname>dbhost</hostname><port>1521</port><database>XE</database><connect_data>sid</connect_data></alias></aliases>")
+        Dim items() As Object = Nothing, filled() As String = Nothing, completed As String = Nothing, seen As New List(Of String)
+        Ui.On(Of frmLogin)(Sub(f)
+                               Dim names As ComboBox = Ui.Find(Of ComboBox)(f, "cboAlias")
+                               items = names.Items.Cast(Of Object).ToArray
+                               names.Text = "de"
+                               Ui.Invoke(f, "cboAlias_KeyUp", names, New KeyEventArgs(Keys.E))
+                               completed = names.Text & "|" & names.SelectedText
+                               names.SelectedIndex = 0
+                               filled = {Ui.Find(Of TextBox)(f, "txtUser").Text, Ui.Find(Of TextBox)(f, "txtDB").Text, CStr(Ui.Find(Of RadioButton)(f, "radioSID").Checked)}
+                               names.SelectedIndex = -1
+                               names.Text = "test02"
+                               Ui.Invoke(f, "cboAlias_Leave", names, EventArgs.Empty)
+                               Ui.Find(Of TextBox)(f, "txtUser").Text = "scott"
+                               Ui.Find(Of TextBox)(f, "txtPassword").Text = "tiger"
+                               Ui.Click(f, "保存(&S)")
+                           End Sub)
+        Ui.Answer(seen)
+        Ui.On(Of frmLogin)(Sub(f)
+                               Ui.Find(Of ComboBox)(f, "cboAlias").SelectedIndex = 0
+                               Ui.Click(f, "削除")
+                           End Sub)
+        Ui.Answer(seen)
+        Ui.On(Of frmLogin)(Sub(f) Ui.Click(f, "&Cancel"))
+        Ui.Run(AddressOf Common.Main)
+        Assert.That(items, Iz.EqualTo({"dev01"}))
+        Assert.That(filled, Iz.EqualTo({"scott", "XE", "True"}))
+        Assert.That(completed, Iz.EqualTo("dev01|v01"))
+        Dim kept As String = File.ReadAllText(Path.Combine(Folder, "svconfig.xml"))
+        Dim saved As New Xml.XmlDocument
+        saved.LoadXml(kept)
+        Assert.That(saved.SelectSingleNode("/aliases/alias[@name='test02']/user").InnerText, Iz.EqualTo("scott"))
+        Assert.That(kept, Does.Not.Contain("dev01").And.Not.Contain("tiger"))
+        Assert.That(seen.Count, Iz.EqualTo(2), "saved, then the question before deleting")
+    End Sub
+
     <Test> Public Sub DecliningOnlyTheSourceTableTurnsSavingSourceOff()
         Dim create As String = CStr(Common.SqlNavigator.Evaluate("string(/sqls/proftab/create)"))
         ProfileTests.Sql((From n As Xml.XPath.XPathNavigator In Common.SqlNavigator.Select("/sqls/proftab/create/sql[@id<1000]") Select n.Value).ToArray)

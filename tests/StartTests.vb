@@ -15,6 +15,12 @@ Public MustInherit Class InFolder
         AppGlobals.EnableOption3 = True
         AppGlobals.EnableOption4 = True
         AppGlobals.VersionText = "2"
+        Licensed(-1)
+    End Sub
+
+    ''' <summary>Sets CheckLicense's cached state: 1 starts a test behind the check, -1 unchecked.</summary>
+    Friend Shared Sub Licensed(Optional ByVal state As Integer = 1)
+        GetType(Common).GetField("licenseState", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, state)
     End Sub
 End Class
 
