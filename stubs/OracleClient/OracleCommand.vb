@@ -146,7 +146,7 @@ Namespace System.Data.OracleClient
         Public Function ExecuteNonQuery() As Integer
             Dim session As OracleConnection = Opened()
             If CommandType = CommandType.StoredProcedure Then
-                session.CallPackage(CommandText.Trim, Parameters)
+                session.PlSql.CallPackage(CommandText.Trim, Parameters)
                 Return -1
             End If
             Return session.Execute(CommandText, Parameters)

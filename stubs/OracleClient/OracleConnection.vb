@@ -307,10 +307,6 @@ Namespace System.Data.OracleClient
             Run("delete from all_objects where owner = :o and object_name = :n and object_type = :t", key)
             Run("delete from all_source where owner = :o and name = :n and type = :t", key)
         End Sub
-
-        Friend Sub CallPackage(ByVal name As String, ByVal parameters As OracleParameterCollection)
-            PlSql.CallPackage(name, parameters)
-        End Sub
     End Class
 
 End Namespace
