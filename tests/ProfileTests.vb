@@ -22,7 +22,7 @@ Public Class ProfileTests
         conn.Close()
     End Sub
 
-    Private Shared Sub FillLogin(ByVal f As frmLogin, ByVal user As String, ByVal aliasName As String)
+    Friend Shared Sub FillLogin(ByVal f As frmLogin, ByVal user As String, ByVal aliasName As String)
         Ui.Find(Of TextBox)(f, "txtUser").Text = user
         Ui.Find(Of ComboBox)(f, "cboAlias").Text = aliasName
     End Sub
@@ -77,7 +77,6 @@ Public Class ProfileTests
     End Sub
 
     Private Shared Sub DoubleClickRow(ByVal f As frmExecute, ByVal grid As String, ByVal handler As String, ByVal row As Integer, ByVal column As Integer)
-        Application.DoEvents()
         Dim cell As Rectangle = CType(Ui.Field(f, grid), DataGrid).GetCellBounds(row, column)
         Ui.Invoke(f, handler & "_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 2, cell.X + 2, cell.Y + 2, 0))
         Ui.Invoke(f, handler & "_MouseDoubleClick", Nothing, EventArgs.Empty)
@@ -287,13 +286,9 @@ Public Class LoginTests
     End Sub
 
     <Test> Public Sub DecliningOnlyTheSourceTableTurnsSavingSourceOff()
-        Dim create As String = CStr(Common.SqlNavigator.Evaluate("string(/sqls/proftab/create)"))
         ProfileTests.Sql((From n As Xml.XPath.XPathNavigator In Common.SqlNavigator.Select("/sqls/proftab/create/sql[@id<1000]") Select n.Value).ToArray)
         Dim saveEnabled As Boolean = True
-        LogIn(Sub(f)
-                  Ui.Find(Of TextBox)(f, "txtUser").Text = "scott"
-                  Ui.Find(Of ComboBox)(f, "cboAlias").Text = "db1"
-              End Sub, "&Cancel")
+        LogIn(Sub(f) ProfileTests.FillLogin(f, "scott", "db1"), "&Cancel")
         Ui.On(Of frmExecute)(Sub(f)
                                  saveEnabled = AppGlobals.EnableOption4
                                  f.Close()

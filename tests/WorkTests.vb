@@ -140,8 +140,7 @@ Public Class WorkTests
 
     <Test> Public Sub ExitEndsTheProgram()
         Ui.On(Of frmLogin)(Sub(f)
-                               Ui.Find(Of TextBox)(f, "txtUser").Text = "scott"
-                               Ui.Find(Of ComboBox)(f, "cboAlias").Text = "db1"
+                               ProfileTests.FillLogin(f, "scott", "db1")
                                Ui.Click(f, "&Login")
                            End Sub)
         Ui.On(Of frmMessageBoxWithHelp)(Sub(f) Ui.Click(f, "&OK"))
