@@ -260,6 +260,8 @@ Friend Class frmExecute
 		Dim oGraphics As Graphics = datagridRuns.CreateGraphics
 
 		datagridRuns.DataSource = dataMasterRun
+		' No new row, as for the units grid (InitializeDatagridDetailColumns).
+		dataMasterRun.DefaultView.AllowNew = False
 		With Me.dsTableStyleRuns
 			.RowHeaderWidth = 17
 			.MappingName = "runs"
@@ -400,6 +402,9 @@ Friend Class frmExecute
         Dim oGraphics As Graphics = datagridUnits.CreateGraphics
 
 		Me.datagridUnits.DataSource = Me.dataMasterUnit
+		' The grid is read-only, so its table offers no new row: Mono's DataGrid would otherwise
+		' edit row 0 of the empty table when the grid is entered, and fail.
+		Me.dataMasterUnit.DefaultView.AllowNew = False
 		With Me.dsTableStyleUnits
 			.RowHeaderWidth = 17
 			.MappingName = "units"

@@ -175,17 +175,23 @@ Public Class ProfileTests
         Assert.That(selected, Iz.EqualTo(2), "P1's row goes to P1's tab")
     End Sub
 
-    <Test> Public Sub DeletingTheProfilerDataRemovesEveryRun()
+    <Test> Public Sub DeletingTheProfilerDataEmptiesRunsAndUnitsAndBothGridsTakeAClick()
         Dim seen As New List(Of String)
-        Dim runs As Integer = -1
+        Dim runs As Integer = -1, shown As Integer = -1
         InMainWindow(Sub(f)
                          Profile(f, "begin" & vbLf & "  null;" & vbLf & "end;", seen)
+                         Dim units As DataGrid = CType(Ui.Field(f, "datagridUnits"), DataGrid)
+                         Dim unitRow As Point = units.GetCellBounds(1, 1).Location + New Size(2, 2)
+                         CType(Ui.Field(f, "tabExecute"), TabControl).SelectedIndex = 1
                          Ui.Answer(seen)
                          Ui.Invoke(f, "mnuToolDeleteProfilerData_Click", Nothing, EventArgs.Empty)
-                         CType(Ui.Field(f, "tabExecute"), TabControl).SelectedIndex = 1
                          runs = CType(Ui.Field(f, "dataMasterRun"), DataTable).Rows.Count
+                         shown = units.VisibleRowCount
+                         Ui.ClickAt(units, unitRow)
+                         Ui.ClickAt(CType(Ui.Field(f, "datagridRuns"), DataGrid), unitRow)
                      End Sub)
         Assert.That(runs, Iz.EqualTo(0))
+        Assert.That(shown, Iz.EqualTo(0), "the units grid shows no rows")
         Assert.That(seen.Count, Iz.EqualTo(2), "the notice after the run and the confirmation; no error")
     End Sub
 

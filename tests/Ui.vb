@@ -52,6 +52,15 @@ Friend Module Ui
         Return Nothing
     End Function
 
+    ''' <summary>Clicks the control at this point with the button messages that Mono's X11 driver hands to its window.</summary>
+    Friend Sub ClickAt(ByVal target As Control, ByVal where As Drawing.Point)
+        Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each msg As Integer In {&H201, &H202}
+            Dim m As Message = Message.Create(target.Handle, msg, New IntPtr(If(msg = &H201, 1, 0)), New IntPtr(where.Y << 16 Or where.X))
+            wndProc.Invoke(target, {m})
+        Next
+    End Sub
+
     Friend Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
