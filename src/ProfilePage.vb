@@ -85,6 +85,9 @@ Class ProfilePage : Inherits TabPage
             If .ExecuteScalar <> mstrUnitTimeStamp Then
                 tsData.ForeColor = Color.Red
                 tsData.SelectionForeColor = Color.Red
+                ' Mono's DataGrid paints rows with the grid's own colours, not the style's.
+                dgData.ForeColor = Color.Red
+                dgData.SelectionForeColor = Color.Red
             End If
         End With
     End Sub

@@ -110,22 +110,37 @@ Public Class ProfileTests
         Assert.That(seen.Count, Iz.EqualTo(1), "the unlicensed notice after a run")
     End Sub
 
+    ''' <summary>How many of the grid's pixels, as Mono draws it, are red.</summary>
+    Private Shared Function RedPixels(ByVal grid As DataGrid) As Integer
+        Using picture As New Bitmap(grid.Width, grid.Height)
+            grid.DrawToBitmap(picture, New Rectangle(Point.Empty, grid.Size))
+            For x As Integer = 0 To picture.Width - 1
+                For y As Integer = 0 To picture.Height - 1
+                    Dim c As Color = picture.GetPixel(x, y)
+                    If c.R > 200 AndAlso c.G < 80 AndAlso c.B < 80 Then RedPixels += 1
+                Next
+            Next
+        End Using
+    End Function
+
     <Test> Public Sub AnUnsavedUnitChangedAfterTheRunShowsItsCurrentSourceInRed()
         Sql(P1)
-        Dim before, after As Color
+        Dim before, after As Integer
         Dim text As Object = Nothing
         InMainWindow(Sub(f)
                          Profile(f, Block, New List(Of String), saveSource:=False)
-                         before = CType(Ui.Field(Results(f).TabPages(1), "tsData"), DataGridTableStyle).ForeColor
+                         Results(f).SelectedIndex = 1
+                         before = RedPixels(CType(Ui.Field(Results(f).TabPages(1), "dgData"), DataGrid))
                          Thread.Sleep(1100)
                          Sql(P1.Replace("null;", "null; null;"))
                          OpenRun(f, 0)
                          Dim page As TabPage = Results(f).TabPages(1)
-                         after = CType(Ui.Field(page, "tsData"), DataGridTableStyle).ForeColor
+                         Results(f).SelectedTab = page
+                         after = RedPixels(CType(Ui.Field(page, "dgData"), DataGrid))
                          text = PageRows(page)(3)("text")
                      End Sub)
-        Assert.That(before, Iz.Not.EqualTo(Color.Red))
-        Assert.That(after, Iz.EqualTo(Color.Red))
+        Assert.That(before, Iz.EqualTo(0), "the unchanged unit is not drawn in red")
+        Assert.That(after, Iz.GreaterThan(50), "the changed unit's lines are drawn in red")
         Assert.That(text, Iz.EqualTo("  null; null;"))
     End Sub
 
