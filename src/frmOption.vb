@@ -6,6 +6,11 @@ Partial Friend Class frmOption
 
         'この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
+        ' Mono resizes the tab pages while it scales the dialog to its font, before it scales their
+        ' controls: laid out then, the anchored controls would grow twice and stand past the dialog's
+        ' right edge. The pages' layout waits until the dialog is scaled (frmOption_Load).
+        tabpView.SuspendLayout()
+        tabpAdvanced.SuspendLayout()
 
         ' OK starts disabled in the designer and is enabled only when Common.CheckLicense(False) returns True.
         If Common.CheckLicense(False) Then
@@ -149,6 +154,11 @@ Partial Friend Class frmOption
             text1 = Nothing
         End If
 
+    End Sub
+
+    Private Sub frmOption_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        tabpView.ResumeLayout(False)
+        tabpAdvanced.ResumeLayout(False)
     End Sub
 
     Private Sub frmOption_Help(ByVal sender As Object, _

@@ -59,6 +59,33 @@ Public Class WorkTests
         Assert.That(AppGlobals.EnableOption3, Iz.False)
     End Sub
 
+    <Test> Public Sub TheOptionsFontButtonsLieInsideTheDialogAndTakeAFontFromTheFontDialog()
+        Dim outside As New List(Of String)
+        Dim shown As String = Nothing
+        ProfileTests.InMainWindow(Sub(f)
+                                      Ui.On(Of frmOption)(Sub(o)
+                                                              For Each name As String In {"cmdPlFontExt", "cmdFontExt"}
+                                                                  Dim b As Button = Ui.Find(Of Button)(o, name)
+                                                                  If Not o.ClientRectangle.Contains(o.RectangleToClient(b.RectangleToScreen(b.ClientRectangle))) Then outside.Add(name)
+                                                              Next
+                                                              Dim fontButton As Button = Ui.Find(Of Button)(o, "cmdFontExt")
+                                                              Ui.ClickAt(fontButton, New Drawing.Point(fontButton.Width \ 2, fontButton.Height \ 2))
+                                                          End Sub)
+                                      ' Mono's font dialog: the size list takes 14.
+                                      Ui.On(Of Form)(Sub(d)
+                                                         d.Controls.OfType(Of ListBox)().First(Function(l) l.Items.Contains("14")).SelectedItem = "14"
+                                                         Ui.Click(d, "OK")
+                                                     End Sub)
+                                      Ui.On(Of frmOption)(Sub(o)
+                                                              shown = Ui.Find(Of TextBox)(o, "txtFont").Text
+                                                              Ui.Click(o, "&Cancel")
+                                                          End Sub)
+                                      Ui.Invoke(f, "mnuToolOptions_Click", Nothing, EventArgs.Empty)
+                                  End Sub)
+        Assert.That(outside, Iz.Empty, "the ... buttons lie inside the dialog")
+        Assert.That(shown, Does.EndWith(", 14pt"))
+    End Sub
+
     <Test> Public Sub RegisteringRefusesAnEmptyNameAndAWrongCode()
         Dim seen As New List(Of String)
         Dim stillOpen As Boolean
