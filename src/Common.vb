@@ -261,7 +261,7 @@ Class Common
         ' Keeps the first two dot-separated parts only, so "10.2.0.1.0" gives 10.2. A version
         ' string with no dot fails at strParts(1).
         Dim strParts() As String = Common.ServerVersion.Split("."c)
-        GetVersion = Convert.ToDouble(strParts(0) & "." & strParts(1))
+        GetVersion = Convert.ToDouble(strParts(0) & "." & strParts(1), Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>

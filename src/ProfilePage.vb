@@ -118,7 +118,7 @@ Class ProfilePage : Inherits TabPage
     'DataGridコントロール内の列定義
     '
     Private Sub CreateColumns()
-        ' Used only to measure header text for the column widths.
+        ' Used only to measure header text for the column widths; disposed at the end.
         Dim g As Graphics = dgData.CreateGraphics()
 
         dgData.DataSource = dtData
@@ -232,7 +232,7 @@ Class ProfilePage : Inherits TabPage
         End With
 
         dgData.TableStyles.Add(tsData)
-
+        g.Dispose()
 
     End Sub
     '
@@ -294,7 +294,9 @@ Class ProfilePage : Inherits TabPage
         ElseIf Not blnAdhoc Then
 
             ' No rows for the unit: retries once with the ad hoc SQL. Passing True stops a second
-            ' retry when that query also returns nothing.
+            ' retry when that query also returns nothing. This reader is closed before the retry
+            ' opens another.
+            reader.Close()
             mstrSQL = mstrSQLadhoc
 
             LoadData(True)
@@ -302,6 +304,7 @@ Class ProfilePage : Inherits TabPage
             ' Runs only after the ad hoc retry, and never for unit number 2.
             CheckTimeStamp()
         End If
+        reader.Close()
     End Sub
 
     Friend Sub ResizeTextColumn()

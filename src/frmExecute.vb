@@ -219,6 +219,7 @@ Friend Class frmExecute
 			End With
 			Me.Cursor = Cursors.Default
 		End If
+		frmProfileDialog?.Dispose()
 	End Sub
 
     ''' <summary>
@@ -241,7 +242,8 @@ Friend Class frmExecute
                 ' A nonzero status means the buffer has no more lines. This is the only way out of
                 ' the loop.
                 If buffer_cmd.Parameters("status").Value <> 0 Then Exit Do
-                strOutput &= buffer_cmd.Parameters("line").Value.Replace(Convert.ToChar(10), Environment.NewLine).Replace(Convert.ToChar(13) & Environment.NewLine, Environment.NewLine) & Environment.NewLine
+                ' An empty line comes back as NULL, which ToString makes "".
+                strOutput &= buffer_cmd.Parameters("line").Value.ToString.Replace(Convert.ToChar(10), Environment.NewLine).Replace(Convert.ToChar(13) & Environment.NewLine, Environment.NewLine) & Environment.NewLine
             Loop
         Catch ex As Exception
             Common.ShowError(ex, "")
@@ -549,6 +551,8 @@ Friend Class frmExecute
                     selectedru.Item("tab_index") = Me.AddDetailedResultPage(sqlwProcedure, sqlwAdhoc, UnitNumber, UnitOwner, UnitName, CType(.Item("unit_timestamp"), String))
                     Me.dataMasterUnit.Rows.Add(selectedru)
                 End While
+                ' Closed through With: SaveSource clears Me.mdataReader while the loop runs.
+                .Close()
             End With
         Catch ex As Exception
             Common.ShowError(ex, "")
@@ -600,9 +604,10 @@ Friend Class frmExecute
                     .Transaction.Commit()
                     .Transaction = Common.Conn.BeginTransaction
                 Catch oraEx As OracleException
-                    ' On an Oracle error the work is rolled back and a fresh transaction is
-                    ' opened. Other exceptions are only logged, and the current transaction is
-                    ' kept.
+                    ' On an Oracle error the error is shown, the work is rolled back and a fresh
+                    ' transaction is opened. Other exceptions are only shown, and the current
+                    ' transaction is kept.
+                    Common.ShowError(oraEx, "")
                     .Transaction.Rollback()
                     .Transaction = Common.Conn.BeginTransaction
                 Catch ex As Exception

@@ -21,6 +21,7 @@ Partial Class frmInputBox
         lblMessage.Text = strMessage
         Text = strTitle
         txtInput.Text = strInput
+        strResult = ""
 
         ShowDialog()
 

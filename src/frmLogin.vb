@@ -119,6 +119,8 @@ Friend Class frmLogin
 
             If strMessage.Length = 0 Then
                 mbCloseCancel = False
+                ' A session left open by a failed try is closed before the next one.
+                Common.Conn?.Close()
                 Common.Conn = New OracleConnection(strConstring)
                 Common.Conn.Open()
                 Common.Cmd = New OracleCommand
@@ -297,7 +299,7 @@ Friend Class frmLogin
         xdoc = New XPathDocument(SVCONFIG_FILE)
 
         nav = xdoc.CreateNavigator()
-        nodes = nav.Select("/aliases/alias[@name='" & Me.cboAlias.Text & "']")
+        nodes = nav.Select("/aliases/alias[@name=" & NameLiteral(Me.cboAlias.Text) & "]")
         Try
             ' Clearing first means a field missing from the alias stays empty and the connect type
             ' falls back to SERVICE_NAME.
@@ -335,6 +337,14 @@ Friend Class frmLogin
 
     End Function
 
+    ''' <summary>
+    ''' The alias name as an XPath string, split around any apostrophe: o'test gives
+    ''' concat('o', "'", 'test', '').
+    ''' </summary>
+    Private Shared Function NameLiteral(ByVal strName As String) As String
+        Return "concat('" & strName.Replace("'", "', ""'"", '") & "', '')"
+    End Function
+
     Private Sub cboAlias_Leave(ByVal sender As Object, ByVal e As EventArgs)
         Me.SelectExactItem(Me.cboAlias)
     End Sub
@@ -370,10 +380,10 @@ Friend Class frmLogin
                 xdoc.LoadXml("<?xml version=""1.0""?><aliases></aliases>")
             Finally
                 rootnode = xdoc.DocumentElement
-                ' An existing alias is removed and appended again, so it moves to the end of the
-                ' file.
-                If Me.cboAlias.SelectedIndex >= 0 Then
-                    rootnode.RemoveChild(rootnode.SelectSingleNode("alias[@name='" & Me.cboAlias.Text & "']"))
+                ' An existing alias, one the list holds, is removed and appended again, so it moves
+                ' to the end of the file.
+                If Me.cboAlias.FindStringExact(Me.cboAlias.Text) >= 0 Then
+                    rootnode.RemoveChild(rootnode.SelectSingleNode("alias[@name=" & NameLiteral(Me.cboAlias.Text) & "]"))
                 Else
                     ' New names go into the sorted combo list without reloading the file.
                     Me.cboAlias.Items.Add(Me.cboAlias.Text)
@@ -472,7 +482,7 @@ Friend Class frmLogin
                     xdoc.Load(SVCONFIG_FILE)
                     rootNode = xdoc.DocumentElement
                     With rootNode
-                        .RemoveChild(.SelectSingleNode("alias[@name='" & cboAlias.Text & "']"))
+                        .RemoveChild(.SelectSingleNode("alias[@name=" & NameLiteral(cboAlias.Text) & "]"))
                     End With
 
                     xdoc.Save(SVCONFIG_FILE)

@@ -41,6 +41,7 @@ Partial Friend Class frmMessageBoxWithHelp
         intButtonTotalWidth = cmdOK.Width + cmdCancel.Width + cmdHelp.Width
         lblMessage.Width = System.Math.Max(intLabelWidthByMsg, intButtonTotalWidth + (ClientSize.Width - (cmdHelp.Left + cmdHelp.Width)) * 2)
         lblMessage.Height = Convert.ToInt32(System.Math.Ceiling(g.MeasureString(strMessage, lblMessage.Font).Height))
+        g.Dispose()
 
         'フォームの大きさを表示に合わせて調整
         Width = intOldFormWidth - intOldLabelWidth + lblMessage.Width

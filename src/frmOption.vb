@@ -97,8 +97,10 @@ Partial Friend Class frmOption
                 xmldoc.LoadXml("<?xml version=""1.0""?><options></options>")
                 root = xmldoc.DocumentElement
             Catch ex As Exception
-                ' 不明なエラー
+                ' 不明なエラー: reported, and the file is written anew from an empty options root.
                 Common.ShowError(ex, "")
+                xmldoc.LoadXml("<?xml version=""1.0""?><options></options>")
+                root = xmldoc.DocumentElement
             Finally
                 Dim elem As System.Xml.XmlElement
 

@@ -8,7 +8,7 @@ Public Class ProfileTests
 
     Private Const P1 As String = "create or replace procedure p1 is" & vbLf & "begin" & vbLf & _
             "  dbms_output.put_line('in p1');" & vbLf & "  null;" & vbLf & "end;"
-    Private Const Block As String = "begin" & vbLf & "  dbms_output.put_line('hello');" & vbLf & "  p1;" & vbLf & _
+    Private Const Block As String = "begin" & vbLf & "  dbms_output.put_line('hello');" & vbLf & "  dbms_output.put_line('');" & vbLf & "  p1;" & vbLf & _
             "  dbms_output.put_line('bye');" & vbLf & "end;"
 
     ''' <summary>Runs statements on the stand-in as SCOTT on db1, as a person would in SQL*Plus.</summary>
@@ -41,14 +41,16 @@ Public Class ProfileTests
         Ui.Run(AddressOf Common.Main)
     End Sub
 
-    ''' <summary>Profiles the block as the menu does, naming the run; the unlicensed notice after it goes into seen.</summary>
-    Friend Shared Sub Profile(ByVal f As frmExecute, ByVal text As String, ByVal seen As List(Of String), Optional ByVal saveSource As Boolean = True)
+    ''' <summary>Profiles the block as the menu does, naming the run; the messages after it, such as the unlicensed notice, go into seen.</summary>
+    Friend Shared Sub Profile(ByVal f As frmExecute, ByVal text As String, ByVal seen As List(Of String), Optional ByVal saveSource As Boolean = True, Optional ByVal messages As Integer = 1)
         Ui.On(Of frmRunName)(Sub(d)
                                  d.txtRunComment.Text = "first"
                                  d.chkSaveSource.Checked = saveSource
                                  Ui.Click(d, "&OK")
                              End Sub)
-        Ui.Answer(seen)
+        For i As Integer = 1 To messages
+            Ui.Answer(seen)
+        Next
         Editor(f).Text = text
         Ui.Invoke(f, "ProfileDatabase")
     End Sub
@@ -101,7 +103,7 @@ Public Class ProfileTests
                          reopened = PageRows(Results(f).TabPages(2))
                      End Sub)
         Assert.That(tabs, Iz.EqualTo({"ユニット", "[2]<anonymous>", "[3]SCOTT.P1", "実行結果"}))
-        Assert.That(output, Iz.EqualTo("hello" & vbLf & "in p1" & vbLf & "bye" & vbLf))
+        Assert.That(output, Iz.EqualTo("hello" & vbLf & vbLf & "in p1" & vbLf & "bye" & vbLf))
         Assert.That(units, Iz.EqualTo(4), "start block, the block, P1, stop block")
         Assert.That(p1Line3("text"), Iz.EqualTo("  dbms_output.put_line('in p1');"))
         Assert.That(p1Line3("total_occur"), Iz.EqualTo(1))
@@ -172,6 +174,18 @@ Public Class ProfileTests
                          output = CType(Results(f).TabPages(Results(f).TabCount - 1), ResultTabPage).ResultText
                      End Sub)
         Assert.That(output, Does.StartWith("ORA-06550: line 3, column 3:" & vbLf & "PLS-00201: identifier 'NOSUCH' must be declared"))
+    End Sub
+
+    <Test> Public Sub ASourceThatCannotBeSavedIsReported()
+        StartTests.Licensed()
+        Sql(P1)
+        Dim seen As New List(Of String)
+        InMainWindow(Sub(f)
+                         ' Readable, as the saved source is read, but refusing new rows.
+                         Sql("alter table plsql_profiler_ps_source rename to kept_source", "create view plsql_profiler_ps_source as select * from kept_source")
+                         Profile(f, "begin" & vbLf & "  p1;" & vbLf & "end;", seen, messages:=2)
+                     End Sub)
+        Assert.That(seen, Has.All.StartWith("ORA-"), "the block's source and P1's")
     End Sub
 
     <Test> Public Sub TheRunsTabListsRunsAndAUnitsRowGoesToItsTab()
@@ -272,6 +286,7 @@ Public Class LoginTests
         File.WriteAllText(Path.Combine(Folder, "svconfig.xml"), "<?xml version=""1.0""?><aliases>" & _
                 "<alias name=""dev01""><user>scott</user><hostname>dbhost</hostname><port>1521</port><database>XE</database><connect_data>sid</connect_data></alias></aliases>")
         Dim items() As Object = Nothing, filled() As String = Nothing, completed As String = Nothing, seen As New List(Of String)
+        Dim reloaded As String = Nothing
         Ui.On(Of frmLogin)(Sub(f)
                                Dim names As ComboBox = Ui.Find(Of ComboBox)(f, "cboAlias")
                                items = names.Items.Cast(Of Object).ToArray
@@ -281,10 +296,16 @@ Public Class LoginTests
                                names.SelectedIndex = 0
                                filled = {Ui.Find(Of TextBox)(f, "txtUser").Text, Ui.Find(Of TextBox)(f, "txtDB").Text, CStr(Ui.Find(Of RadioButton)(f, "radioSID").Checked)}
                                names.SelectedIndex = -1
-                               names.Text = "test02"
+                               names.Text = "o'test"
                                Ui.Invoke(f, "cboAlias_Leave", names, EventArgs.Empty)
                                Ui.Find(Of TextBox)(f, "txtUser").Text = "scott"
                                Ui.Find(Of TextBox)(f, "txtPassword").Text = "tiger"
+                               Ui.Click(f, "保存(&S)")
+                           End Sub)
+        Ui.Answer(seen)
+        Ui.On(Of frmLogin)(Sub(f)
+                               Ui.Find(Of ComboBox)(f, "cboAlias").SelectedIndex = 1
+                               reloaded = Ui.Find(Of TextBox)(f, "txtUser").Text
                                Ui.Click(f, "保存(&S)")
                            End Sub)
         Ui.Answer(seen)
@@ -301,9 +322,10 @@ Public Class LoginTests
         Dim kept As String = File.ReadAllText(Path.Combine(Folder, "svconfig.xml"))
         Dim saved As New Xml.XmlDocument
         saved.LoadXml(kept)
-        Assert.That(saved.SelectSingleNode("/aliases/alias[@name='test02']/user").InnerText, Iz.EqualTo("scott"))
+        Assert.That(reloaded, Iz.EqualTo("scott"))
+        Assert.That(saved.SelectNodes("/aliases/alias[@name=""o'test""]/user").Cast(Of Xml.XmlNode).Single.InnerText, Iz.EqualTo("scott"))
         Assert.That(kept, Does.Not.Contain("dev01").And.Not.Contain("tiger"))
-        Assert.That(seen.Count, Iz.EqualTo(2), "saved, then the question before deleting")
+        Assert.That(seen.Count, Iz.EqualTo(3), "saved twice, then the question before deleting")
     End Sub
 
     <Test> Public Sub DecliningOnlyTheSourceTableTurnsSavingSourceOff()

@@ -36,17 +36,21 @@ Public Class WorkTests
 
     <Test> Public Sub OptionsOkWritesOptionXmlAppliesItAndTheNextStartReadsItBack()
         StartTests.Licensed()
-        Dim format As String = Nothing
+        Dim format As String = Nothing, seen As New List(Of String)
         ProfileTests.InMainWindow(Sub(f)
+                                      ' A file that cannot be read is reported and written anew.
+                                      File.WriteAllText(Path.Combine(Folder, "option.xml"), "<options>")
                                       Ui.On(Of frmOption)(Sub(o)
                                                               Ui.Find(Of NumericUpDown)(o, "nudDecimalPlaces").Value = 4
                                                               Ui.Find(Of CheckBox)(o, "chkSaveSource").Checked = False
                                                               Ui.Click(o, "&OK")
                                                           End Sub)
+                                      Ui.Answer(seen)
                                       Ui.Invoke(f, "mnuToolOptions_Click", Nothing, EventArgs.Empty)
                                       format = CType(CType(Ui.Field(f, "datagridRuns"), DataGrid).TableStyles(0).GridColumnStyles("run_total_time"), DataGridTextBoxColumn).Format
                                   End Sub)
         Assert.That(format, Iz.EqualTo("N4"))
+        Assert.That(seen.Count, Iz.EqualTo(1))
         Dim written As New XmlDocument
         written.Load(Path.Combine(Folder, "option.xml"))
         Assert.That(written.SelectSingleNode("/options/DecimalPlaces").InnerText, Iz.EqualTo("4"))

@@ -18,20 +18,20 @@ Friend Class RichTextBoxEx
             ByVal hWnd As IntPtr, _
             ByVal msg As Integer, _
             ByVal wParam As Integer, _
-            ByVal lParam() As Integer) _
+            ByVal lParam As Integer) _
                 As Integer
     End Function
 
     Friend Sub New()
         MyBase.New()
 
-        ' This two-element array is passed as lParam to both the get and set messages.
-        Dim hFlagsChar() As Integer = New Integer(1) {}
-        hFlagsChar(0) = 0
+        ' The get message returns the language options; the set message takes them, with
+        ' IMF_DUALFONT added, as its lParam.
+        Dim hFlagsChar As Integer
         ' Reading Handle creates the native window inside the constructor, so both messages reach
         ' a live control.
-        SendMessage(Me.Handle, EM_GETLANGOPTIONS, 0, hFlagsChar)
-        hFlagsChar(1) = RichTextBoxEx.IMF_DUALFONT
+        hFlagsChar = SendMessage(Me.Handle, EM_GETLANGOPTIONS, 0, 0)
+        hFlagsChar = hFlagsChar Or RichTextBoxEx.IMF_DUALFONT
         SendMessage(Me.Handle, EM_SETLANGOPTIONS, 0, hFlagsChar)
     End Sub
 End Class

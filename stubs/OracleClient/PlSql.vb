@@ -75,7 +75,8 @@ Namespace System.Data.OracleClient
                     If output.Count > 0 Then
                         Dim line As String = output.Dequeue
                         outputUsed -= line.Length
-                        parameters("line").Value = line
+                        ' An empty line comes back as NULL, as Oracle's empty string is NULL.
+                        parameters("line").Value = If(line.Length = 0, DBNull.Value, CObj(line))
                         parameters("status").Value = 0S
                     Else
                         parameters("line").Value = DBNull.Value
