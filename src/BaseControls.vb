@@ -5,7 +5,7 @@ Class ReadOnlyGrid
     Friend Sub New()
         ' The grid is display-only; the handlers below turn it into a whole-row selector.
         Me.ReadOnly = True
-        Font = AppGlobals.PrimaryFont
+        Font = AppGlobals.GridFont
         AddHandler Me.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
         AddHandler Me.Paint, AddressOf Grid_Paint
     End Sub

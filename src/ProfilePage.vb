@@ -177,7 +177,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                     "実行時間(milli sec)", dgData.Font).Width) + 16)
-            .Format = "N" & AppGlobals.VersionText
+            .Format = "N" & AppGlobals.DecimalPlaces
         End With
 
         With colTotalOccur
@@ -195,7 +195,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                             "最短実行時間", dgData.Font).Width) + 16)
-            .Format = "N" & AppGlobals.VersionText
+            .Format = "N" & AppGlobals.DecimalPlaces
         End With
 
         With colMaxTime
@@ -204,7 +204,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                             "最長実行時間", dgData.Font).Width) + 16)
-            .Format = "N" & AppGlobals.VersionText
+            .Format = "N" & AppGlobals.DecimalPlaces
         End With
 
         With colAvgTime
@@ -213,7 +213,7 @@ Class ProfilePage : Inherits TabPage
             .Width = _
                     Convert.ToInt32(Math.Ceiling(g.MeasureString( _
                             "平均実行時間", dgData.Font).Width) + 16)
-            .Format = "N" & AppGlobals.VersionText
+            .Format = "N" & AppGlobals.DecimalPlaces
         End With
 
         With colText
@@ -263,10 +263,10 @@ Class ProfilePage : Inherits TabPage
                     If .Item("total_time") Is DBNull.Value Then
                         x("total_time") = DBNull.Value
                     Else
-                        ' All three time columns divide by the same AppGlobals.SizeLimit, so they share one
+                        ' All three time columns divide by the same AppGlobals.TimeUnitDivisor, so they share one
                         ' unit. Null values are copied as null instead of going through the
                         ' division.
-                        x("total_time") = .Item("total_time") / AppGlobals.SizeLimit
+                        x("total_time") = .Item("total_time") / AppGlobals.TimeUnitDivisor
                     End If
 
                     x("total_occur") = .Item("total_occur")
@@ -274,13 +274,13 @@ Class ProfilePage : Inherits TabPage
                     If .Item("min_time") Is DBNull.Value Then
                         x("min_time") = DBNull.Value
                     Else
-                        x("min_time") = .Item("min_time") / AppGlobals.SizeLimit
+                        x("min_time") = .Item("min_time") / AppGlobals.TimeUnitDivisor
                     End If
 
                     If .Item("max_time") Is DBNull.Value Then
                         x("max_time") = DBNull.Value
                     Else
-                        x("max_time") = .Item("max_time") / AppGlobals.SizeLimit
+                        x("max_time") = .Item("max_time") / AppGlobals.TimeUnitDivisor
                     End If
 
                     x("text") = .Item("text")

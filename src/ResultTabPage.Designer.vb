@@ -24,7 +24,7 @@ Partial Friend Class ResultTabPage
         Me.txtResult.Multiline = True
         Me.txtResult.ReadOnly = True
         Me.txtResult.WordWrap = False
-        Me.txtResult.Font = AppGlobals.SecondaryFont
+        Me.txtResult.Font = AppGlobals.EditorFont
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtResult})
 
     End Sub

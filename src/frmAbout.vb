@@ -24,7 +24,7 @@ Friend Class frmAbout
                     Me.lblDB.Text = buf + _
                                     Environment.NewLine + _
                                     "PL/SQL Profiler API Version " + _
-                                    AppGlobals.DataPath
+                                    AppGlobals.ProfilerApiVersion
 
                 End With
             Catch oraExp As System.Data.OracleClient.OracleException

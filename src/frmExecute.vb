@@ -134,7 +134,7 @@ Friend Class frmExecute
 					' Output must be enabled in this session before the block runs, or the block's
 					' put_line text is not buffered for GetOutputBuffer.
 					.CommandText = "dbms_output.enable"
-					.Parameters.Add("buffer_size", OracleType.Number).Value = AppGlobals.IntervalMilliseconds
+					.Parameters.Add("buffer_size", OracleType.Number).Value = AppGlobals.OutputBufferSize
 					.CommandType = CommandType.StoredProcedure
 					.ExecuteNonQuery()
 					.Parameters.Clear()
@@ -179,10 +179,10 @@ Friend Class frmExecute
 					Finally
 						Try
 							.CommandType = CommandType.Text
-							' With AppGlobals.EnableOption2, the block's changes are undone and a new
+							' With AppGlobals.RollbackExecution, the block's changes are undone and a new
 							' transaction is opened at once. The anonymous block's source is saved
 							' only on this path, under the run number and a fixed timestamp.
-							If AppGlobals.EnableOption2 Then
+							If AppGlobals.RollbackExecution Then
 								.Transaction.Rollback()
 								.Transaction = Common.Conn.BeginTransaction
 								If objParameters(2) = True Then
@@ -317,7 +317,7 @@ Friend Class frmExecute
 			.MappingName = "run_total_time"
 			.HeaderText = "実行時間(milli sec)"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("実行時間(milli sec)", datagridRuns.Font).Width) + 16)
-			.Format = "N" & AppGlobals.VersionText
+			.Format = "N" & AppGlobals.DecimalPlaces
 		End With
 
 		Dim RunComment1 As New TextColumn
@@ -364,8 +364,8 @@ Friend Class frmExecute
 				drRun.Item("run_date") = .Item("run_date")
 				drRun.Item("run_comment") = .Item("run_comment")
 				drRun.Item("run_owner") = .Item("run_owner")
-				' Stored times are divided by AppGlobals.SizeLimit to match the milliseconds header.
-				drRun.Item("run_total_time") = .Item("run_total_time") / AppGlobals.SizeLimit
+				' Stored times are divided by AppGlobals.TimeUnitDivisor to match the milliseconds header.
+				drRun.Item("run_total_time") = .Item("run_total_time") / AppGlobals.TimeUnitDivisor
 				drRun.Item("run_comment1") = .Item("run_comment1")
 				Me.dataMasterRun.Rows.Add(drRun)
 			End While
@@ -466,7 +466,7 @@ Friend Class frmExecute
 			.MappingName = "total_time"
 			.HeaderText = "実行時間(milli sec)"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("実行時間(milli sec)", datagridUnits.Font).Width)) + 16
-			.Format = "N" & AppGlobals.VersionText
+			.Format = "N" & AppGlobals.DecimalPlaces
 		End With
 
         With Me.dsTableStyleUnits.GridColumnStyles
@@ -532,7 +532,7 @@ Friend Class frmExecute
                             .Add("owner", OracleType.VarChar)
                             .Add("name", OracleType.VarChar)
                             .Add("bug4044091", OracleType.Number)
-                            If AppGlobals.EnableOption1 Then
+                            If AppGlobals.Bug4044091 Then
                                 ' -1 when Bug4044091 is set, 0 otherwise.
                                 Common.Cmd.Parameters("bug4044091").Value = -1
                             Else
@@ -546,7 +546,7 @@ Friend Class frmExecute
                     selectedru.Item("unit_owner") = UnitOwner
                     selectedru.Item("unit_name") = UnitName
                     selectedru.Item("unit_type") = .Item("unit_type")
-                    selectedru.Item("total_time") = .Item("total_time") / AppGlobals.SizeLimit
+                    selectedru.Item("total_time") = .Item("total_time") / AppGlobals.TimeUnitDivisor
                     ' Stores 0 when no page was added, otherwise the 1-based tab position.
                     selectedru.Item("tab_index") = Me.AddDetailedResultPage(sqlwProcedure, sqlwAdhoc, UnitNumber, UnitOwner, UnitName, CType(.Item("unit_timestamp"), String))
                     Me.dataMasterUnit.Rows.Add(selectedru)
@@ -660,9 +660,9 @@ Friend Class frmExecute
             ' Columns are found by mapping name, so the new decimal places apply to both time
             ' columns at once.
             Dim numerical As DataGridTextBoxColumn = CType(datagridRuns.TableStyles.Item(0).GridColumnStyles.Item("run_total_time"), DataGridTextBoxColumn)
-            numerical.Format = "N" & AppGlobals.VersionText
+            numerical.Format = "N" & AppGlobals.DecimalPlaces
             numerical = CType(datagridUnits.TableStyles.Item(0).GridColumnStyles.Item("total_time"), DataGridTextBoxColumn)
-            numerical.Format = "N" & AppGlobals.VersionText
+            numerical.Format = "N" & AppGlobals.DecimalPlaces
 			Call ApplyCurrentFont()
 		End If
 	End Sub
@@ -684,17 +684,17 @@ Friend Class frmExecute
                 xpNodeIterator = xpNavigator.Select("/options/TabString")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    AppGlobals.DisplayCount = CType(xpNodeIterator.Current.Value, Integer)
+                    AppGlobals.TabWidth = CType(xpNodeIterator.Current.Value, Integer)
                 End If
                 xpNodeIterator = xpNavigator.Select("/options/DecimalPlaces")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    AppGlobals.VersionText = xpNodeIterator.Current.Value
+                    AppGlobals.DecimalPlaces = xpNodeIterator.Current.Value
                 End If
                 xpNodeIterator = xpNavigator.Select("/options/OutputBuffer")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    AppGlobals.IntervalMilliseconds = CType(xpNodeIterator.Current.Value, Integer)
+                    AppGlobals.OutputBufferSize = CType(xpNodeIterator.Current.Value, Integer)
                 End If
                 xpNodeIterator = xpNavigator.Select("/options/FontName")
                 If xpNodeIterator.Count > 0 Then
@@ -719,12 +719,12 @@ Friend Class frmExecute
                 xpNodeIterator = xpNavigator.Select("/options/SaveSource")
                 If xpNodeIterator.Count > 0 Then
                     xpNodeIterator.MoveNext()
-                    AppGlobals.EnableOption3 = CType(xpNodeIterator.Current.Value, Boolean)
+                    AppGlobals.SaveSource = CType(xpNodeIterator.Current.Value, Boolean)
                 End If
             Else
                 ' Without an environment, only the decimal places are reset. The fonts keep their
                 ' current values.
-                AppGlobals.VersionText = "2"
+                AppGlobals.DecimalPlaces = "2"
             End If
         Catch ex As FileNotFoundException
             ' A missing options file is expected and is not logged. Any other missing file is
@@ -739,15 +739,15 @@ Friend Class frmExecute
             xpNavigator = Nothing
             xmlOptions = Nothing
             ' Built in Finally, so valid fonts exist even when reading the options failed.
-            AppGlobals.PrimaryFont = New System.Drawing.Font(sNameFrm, iSizeFrm)
-            AppGlobals.SecondaryFont = New System.Drawing.Font(sNamePRC, iSizePRC)
+            AppGlobals.GridFont = New System.Drawing.Font(sNameFrm, iSizeFrm)
+            AppGlobals.EditorFont = New System.Drawing.Font(sNamePRC, iSizePRC)
         End Try
     End Sub
 
     Private Sub ApplyCurrentFont()
-        rtxtProcedure.Font = AppGlobals.SecondaryFont
-        datagridRuns.Font = AppGlobals.PrimaryFont
-        datagridUnits.Font = AppGlobals.PrimaryFont
+        rtxtProcedure.Font = AppGlobals.EditorFont
+        datagridRuns.Font = AppGlobals.GridFont
+        datagridUnits.Font = AppGlobals.GridFont
     End Sub
 
 #Region " TabClick "

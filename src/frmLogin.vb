@@ -140,7 +140,7 @@ Friend Class frmLogin
                         .Parameters.Clear()
 
                         ' For major 2 and minor 0 this gives "2.0".
-                        AppGlobals.DataPath = CType(profmajor.Value & "." & profminor.Value, String)
+                        AppGlobals.ProfilerApiVersion = CType(profmajor.Value & "." & profminor.Value, String)
                         ' Keeps the text before the first space. If the version string has no
                         ' space, Substring throws and the general handler below keeps the dialog
                         ' open.
@@ -182,8 +182,8 @@ Friend Class frmLogin
                             Else
                                 ' Declining the source table does not block login, unlike the
                                 ' profiler tables; only these two flags are cleared.
-                                AppGlobals.EnableOption4 = False
-                                AppGlobals.EnableOption3 = False
+                                AppGlobals.SaveSourceEnabled = False
+                                AppGlobals.SaveSource = False
                             End If
                         End If
                     Catch Ex As OracleException

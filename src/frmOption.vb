@@ -18,22 +18,22 @@ Partial Friend Class frmOption
         End If
 
         ' NumericUpDown throws if the value lies outside its designer range of 0 to 6.
-        nudDecimalPlaces.Value = CType(AppGlobals.VersionText, Integer)
+        nudDecimalPlaces.Value = CType(AppGlobals.DecimalPlaces, Integer)
         ' Oracle不具合対応
-        chkBug4044091.Checked = AppGlobals.EnableOption1
+        chkBug4044091.Checked = AppGlobals.Bug4044091
 
         ' フォント設定
-        m_font = AppGlobals.PrimaryFont
+        m_font = AppGlobals.GridFont
         ' Shown as name and point size, e.g. "MS UI Gothic, 9pt".
         txtFont.Text = m_font.Name & ", " & m_font.SizeInPoints & "pt"
-        m_plFont = AppGlobals.SecondaryFont
+        m_plFont = AppGlobals.EditorFont
         txtPlFont.Text = m_plFont.Name & ", " & m_plFont.SizeInPoints & "pt"
 
         ' DBMS_OUTPUTのバッファサイズ
-        nudOutputBuffer.Value = CType(AppGlobals.IntervalMilliseconds, Decimal)
+        nudOutputBuffer.Value = CType(AppGlobals.OutputBufferSize, Decimal)
 
         ' 実行時のソースを保存する
-        chkSaveSource.Checked = AppGlobals.EnableOption3
+        chkSaveSource.Checked = AppGlobals.SaveSource
         Common.RouteHelp(Me, AddressOf frmOption_Help)
     End Sub
 
@@ -72,17 +72,17 @@ Partial Friend Class frmOption
 
             ' 値を設定
             ' Oracle不具合対応
-            AppGlobals.EnableOption1 = chkBug4044091.Checked
+            AppGlobals.Bug4044091 = chkBug4044091.Checked
             ' 小数部の桁数
-            AppGlobals.VersionText = CType(nudDecimalPlaces.Value, String)
+            AppGlobals.DecimalPlaces = CType(nudDecimalPlaces.Value, String)
             ' ファイル出力用フォント
-            AppGlobals.PrimaryFont = Me.m_font
+            AppGlobals.GridFont = Me.m_font
             ' PL/SQL編集用フォント
-            AppGlobals.SecondaryFont = Me.m_plFont
+            AppGlobals.EditorFont = Me.m_plFont
             ' DBMS_OUTPUTのバッファサイズ
-            AppGlobals.IntervalMilliseconds = CType(CType(nudOutputBuffer.Value, String), Integer)
+            AppGlobals.OutputBufferSize = CType(CType(nudOutputBuffer.Value, String), Integer)
             ' 実行時のソースを保存する
-            AppGlobals.EnableOption3 = chkSaveSource.Checked
+            AppGlobals.SaveSource = chkSaveSource.Checked
 
             ' The Finally block writes the elements after either load branch. RemoveAll drops
             ' every existing child and attribute, so the file ends up holding only the elements
@@ -106,10 +106,10 @@ Partial Friend Class frmOption
 
                 elem = xmldoc.CreateElement("OutputBuffer")
                 ' The buffer size ranges from 0 to 1,000,000 in steps of 2000.
-                elem.InnerText = CType(AppGlobals.IntervalMilliseconds, String)
+                elem.InnerText = CType(AppGlobals.OutputBufferSize, String)
                 root.AppendChild(elem)
                 elem = xmldoc.CreateElement("DecimalPlaces")
-                elem.InnerText = AppGlobals.VersionText
+                elem.InnerText = AppGlobals.DecimalPlaces
                 root.AppendChild(elem)
                 elem = xmldoc.CreateElement("FontName")
                 elem.InnerText = m_font.Name
@@ -130,11 +130,11 @@ Partial Friend Class frmOption
 
                 xmldoc.Save(AppGlobals.OptionFileName)
             End Try
-            If Not (AppGlobals.PrimaryFont.Equals(m_font)) Then
-                AppGlobals.PrimaryFont = m_font
+            If Not (AppGlobals.GridFont.Equals(m_font)) Then
+                AppGlobals.GridFont = m_font
             End If
-            If Not (AppGlobals.SecondaryFont.Equals(m_plFont)) Then
-                AppGlobals.SecondaryFont = m_plFont
+            If Not (AppGlobals.EditorFont.Equals(m_plFont)) Then
+                AppGlobals.EditorFont = m_plFont
             End If
         Catch ex As Exception
             Common.ShowError(ex, "")

@@ -7,8 +7,8 @@ Friend Class frmRunName
         InitializeComponent()
 
         ' When saving source is disabled the box is forced off, so buf(2) is then always False.
-        If AppGlobals.EnableOption4 Then
-            Me.chkSaveSource.Checked = AppGlobals.EnableOption3
+        If AppGlobals.SaveSourceEnabled Then
+            Me.chkSaveSource.Checked = AppGlobals.SaveSource
             Me.chkSaveSource.Enabled = True
         Else
             Me.chkSaveSource.Checked = False

@@ -333,7 +333,7 @@ Public Class LoginTests
         Dim saveEnabled As Boolean = True
         LogIn(Sub(f) ProfileTests.FillLogin(f, "scott", "db1"), "&Cancel")
         Ui.On(Of frmExecute)(Sub(f)
-                                 saveEnabled = AppGlobals.EnableOption4
+                                 saveEnabled = AppGlobals.SaveSourceEnabled
                                  f.Close()
                              End Sub)
         Ui.Run(AddressOf Common.Main)

@@ -12,9 +12,9 @@ Public MustInherit Class InFolder
         Environment.CurrentDirectory = Folder
         Environment.SetEnvironmentVariable("ORACLE_STANDIN_DIR", Folder)
         ' Settings that a test's login or options may have changed for the whole process.
-        AppGlobals.EnableOption3 = True
-        AppGlobals.EnableOption4 = True
-        AppGlobals.VersionText = "2"
+        AppGlobals.SaveSource = True
+        AppGlobals.SaveSourceEnabled = True
+        AppGlobals.DecimalPlaces = "2"
         Licensed(-1)
     End Sub
 

@@ -56,11 +56,11 @@ Public Class WorkTests
         Assert.That(written.SelectSingleNode("/options/DecimalPlaces").InnerText, Iz.EqualTo("4"))
         Assert.That(written.SelectSingleNode("/options/SaveSource").InnerText, Iz.EqualTo("False"))
 
-        AppGlobals.VersionText = "2"
-        AppGlobals.EnableOption3 = True
+        AppGlobals.DecimalPlaces = "2"
+        AppGlobals.SaveSource = True
         ProfileTests.InMainWindow(Sub(f) f.Refresh(), createTables:=False)
-        Assert.That(AppGlobals.VersionText, Iz.EqualTo("4"))
-        Assert.That(AppGlobals.EnableOption3, Iz.False)
+        Assert.That(AppGlobals.DecimalPlaces, Iz.EqualTo("4"))
+        Assert.That(AppGlobals.SaveSource, Iz.False)
     End Sub
 
     <Test> Public Sub TheOptionsFontButtonsLieInsideTheDialogAndTakeAFontFromTheFontDialog()
