@@ -22,7 +22,7 @@ Class ProfilePage : Inherits TabPage
     Private mstrUnitName As String
     Private mstrUnitTimeStamp As String
 
-    Public HasData As String = True
+    Public HasData As Boolean = True
 
     Friend Sub New()
         MyBase.New()
@@ -255,37 +255,37 @@ Class ProfilePage : Inherits TabPage
         If reader.HasRows Then
 
             With reader
-                Dim x As DataRow
+                Dim drLine As DataRow
                 While .Read
-                    x = dtData.NewRow
-                    x("line") = .Item("line")
+                    drLine = dtData.NewRow
+                    drLine("line") = .Item("line")
 
                     If .Item("total_time") Is DBNull.Value Then
-                        x("total_time") = DBNull.Value
+                        drLine("total_time") = DBNull.Value
                     Else
                         ' All three time columns divide by the same AppGlobals.TimeUnitDivisor, so they share one
                         ' unit. Null values are copied as null instead of going through the
                         ' division.
-                        x("total_time") = .Item("total_time") / AppGlobals.TimeUnitDivisor
+                        drLine("total_time") = .Item("total_time") / AppGlobals.TimeUnitDivisor
                     End If
 
-                    x("total_occur") = .Item("total_occur")
+                    drLine("total_occur") = .Item("total_occur")
 
                     If .Item("min_time") Is DBNull.Value Then
-                        x("min_time") = DBNull.Value
+                        drLine("min_time") = DBNull.Value
                     Else
-                        x("min_time") = .Item("min_time") / AppGlobals.TimeUnitDivisor
+                        drLine("min_time") = .Item("min_time") / AppGlobals.TimeUnitDivisor
                     End If
 
                     If .Item("max_time") Is DBNull.Value Then
-                        x("max_time") = DBNull.Value
+                        drLine("max_time") = DBNull.Value
                     Else
-                        x("max_time") = .Item("max_time") / AppGlobals.TimeUnitDivisor
+                        drLine("max_time") = .Item("max_time") / AppGlobals.TimeUnitDivisor
                     End If
 
-                    x("text") = .Item("text")
+                    drLine("text") = .Item("text")
 
-                    dtData.Rows.Add(x)
+                    dtData.Rows.Add(drLine)
                 End While
             End With
 

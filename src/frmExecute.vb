@@ -14,14 +14,14 @@ Friend Class frmExecute
 		'''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 		Call InitializeForm()
 		Me.Icon = CType(Common.ResManager.GetObject("icon"), System.Drawing.Icon)
-		Me.Text = "Profile Shower for PL/SQL"
+		Me.Text = Common.AppTitle
 		' Show the editor as the focused control once the form opens.
 		Me.rtxtProcedure.Select()
 		' Order matters: the grids must exist before their columns are set up, and
 		' ApplyCurrentEnvironments reads the current grid and editor fonts as defaults, so every
 		' control has to be built first.
-		Call InitializeObjects()
 		Call InitializeDatagridMaster()
+		Call InitializeDatagridMasterColumns()
 		Call InitializeDatagridDetail()
 		Call InitializeDatagridDetailColumns()
 		Call ApplyCurrentEnvironments()
@@ -68,7 +68,7 @@ Friend Class frmExecute
 		Me.tabpExecute.Controls.Add(Me.rtxtProcedure)
 	End Sub
 
-	Private Sub InitializeObjects()
+	Private Sub InitializeDatagridMaster()
 		datagridRuns = New ReadOnlyGrid
 		CType(datagridRuns, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.tabpRuns.Controls.Add(datagridRuns)
@@ -189,8 +189,8 @@ Friend Class frmExecute
 									SaveSource("<anonymous>", "<anonymous>", "1900/01/01:00:00:00", lngRunNumber)
 								End If
 							End If
-							' If the environment cannot be loaded, profiling is switched off both
-							' on the menu and on the toolbar.
+							' Without a licence, profiling is switched off both on the menu and
+							' on the toolbar.
 							If Not Common.CheckLicense(False) Then
 								mnuExecuteProfiler.Enabled = False
 								toolExecuteProfiler.Enabled = False
@@ -200,7 +200,7 @@ Friend Class frmExecute
 							Common.ShowError(ex, "")
 						Finally
 							' Order matters: the buffered output is read first. LoadProcedures
-							' then calls LoadUnits, which removes every result tab but the first.
+							' then calls ClearUnits, which removes every result tab but the first.
 							' The output tab is added last so that it survives and ends up as the
 							' final tab.
 							GetOutputBuffer(tabpOutput)
@@ -258,7 +258,7 @@ Friend Class frmExecute
         buffer_cmd = Nothing
 	End Sub
 
-	Private Sub InitializeDatagridMaster()
+	Private Sub InitializeDatagridMasterColumns()
 		Dim oGraphics As Graphics = datagridRuns.CreateGraphics
 
 		datagridRuns.DataSource = dataMasterRun
@@ -440,8 +440,8 @@ Friend Class frmExecute
 			.Width = 0
 		End With
 
-		Dim UnityOwner As New TextColumn
-		With UnityOwner
+		Dim UnitOwner As New TextColumn
+		With UnitOwner
 			.MappingName = "unit_owner"
 			.HeaderText = "所有者"
 			.Width = Convert.ToInt32(Math.Ceiling(oGraphics.MeasureString("<anonymous>", datagridUnits.Font).Width)) + 2
@@ -472,7 +472,7 @@ Friend Class frmExecute
         With Me.dsTableStyleUnits.GridColumnStyles
             .Add(UnitTabIndex)
             .Add(UnitNumber)
-            .Add(UnityOwner)
+            .Add(UnitOwner)
             .Add(UnitName)
             .Add(UnitType)
             .Add(UnitTotalTime)
@@ -484,7 +484,7 @@ Friend Class frmExecute
 	''' Removes every result tab except the units tab at index 0. The count is taken once and index
 	''' 1 is removed each time. For example, with 4 tabs, index 1 is removed 3 times.
 	''' </summary>
-	Private Sub LoadUnits()
+	Private Sub ClearUnits()
 		Me.dataMasterUnit.Clear()
 		Dim iCount As Integer
 		For iCount = 1 To Me.tabResults.TabPages.Count - 1
@@ -508,7 +508,7 @@ Friend Class frmExecute
 			' in tab_index start from 1 again. The grid is unbound while the table fills, as in
 			' LoadRunsList.
 			datagridUnits.DataSource = Nothing
-			Call LoadUnits()
+			Call ClearUnits()
 
             sqlwProcedure = Common.GetSql("/sqls/data/saved/sql")
             Dim sqlwAdhoc As String = Common.GetSql("/sqls/data/adhoc/sql")
@@ -540,16 +540,16 @@ Friend Class frmExecute
                             End If
                         End If
                     End With
-                    Dim selectedru As DataRow = Me.dataMasterUnit.NewRow
+                    Dim drUnit As DataRow = Me.dataMasterUnit.NewRow
 
-                    selectedru.Item("unit_number") = UnitNumber
-                    selectedru.Item("unit_owner") = UnitOwner
-                    selectedru.Item("unit_name") = UnitName
-                    selectedru.Item("unit_type") = .Item("unit_type")
-                    selectedru.Item("total_time") = .Item("total_time") / AppGlobals.TimeUnitDivisor
+                    drUnit.Item("unit_number") = UnitNumber
+                    drUnit.Item("unit_owner") = UnitOwner
+                    drUnit.Item("unit_name") = UnitName
+                    drUnit.Item("unit_type") = .Item("unit_type")
+                    drUnit.Item("total_time") = .Item("total_time") / AppGlobals.TimeUnitDivisor
                     ' Stores 0 when no page was added, otherwise the 1-based tab position.
-                    selectedru.Item("tab_index") = Me.AddDetailedResultPage(sqlwProcedure, sqlwAdhoc, UnitNumber, UnitOwner, UnitName, CType(.Item("unit_timestamp"), String))
-                    Me.dataMasterUnit.Rows.Add(selectedru)
+                    drUnit.Item("tab_index") = Me.AddDetailedResultPage(sqlwProcedure, sqlwAdhoc, UnitNumber, UnitOwner, UnitName, CType(.Item("unit_timestamp"), String))
+                    Me.dataMasterUnit.Rows.Add(drUnit)
                 End While
                 ' Closed through With: SaveSource clears Me.mdataReader while the loop runs.
                 .Close()
@@ -629,7 +629,7 @@ Friend Class frmExecute
         ' read is disposed and 0 is returned.
         If strUnitOwner <> "<anonymous>" Or intUnitNumber = 2 Then
             Dim tabpResult As New ProfilePage(strSQL, strSQLadhoc, intUnitNumber, strUnitOwner, strUnitName, strUnitTimeStamp)
-            If CBool(tabpResult.HasData) Then
+            If tabpResult.HasData Then
                 Me.tabResults.TabPages.Add(tabpResult)
                 tabpResult.ResizeTextColumn()
                 ' Count after adding is the new tab's index plus 1. The units tab occupies index
@@ -648,8 +648,8 @@ Friend Class frmExecute
 	End Sub
 
 	Private Sub mnuHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		Dim Version As New frmAbout
-		Version.ShowDialog()
+		Dim About As New frmAbout
+		About.ShowDialog()
 
         Call RestoreToolBarStatus()
 	End Sub
@@ -722,7 +722,7 @@ Friend Class frmExecute
                     AppGlobals.SaveSource = CType(xpNodeIterator.Current.Value, Boolean)
                 End If
             Else
-                ' Without an environment, only the decimal places are reset. The fonts keep their
+                ' Without a licence, only the decimal places are reset. The fonts keep their
                 ' current values.
                 AppGlobals.DecimalPlaces = "2"
             End If
@@ -776,7 +776,7 @@ Friend Class frmExecute
 		If Me.tabExecute.SelectedTab Is Me.tabpRuns Then
 			Call LoadRunsList()
 		End If
-		Call LoadUnits()
+		Call ClearUnits()
 		Me.Cursor = Cursors.Default
 	End Sub
 
@@ -939,8 +939,8 @@ Friend Class frmExecute
 
 	Private Sub mnuFile_Popup(ByVal sender As Object, ByVal e As System.EventArgs)
 		If Me.tabExecute.SelectedTab.Tag = "tabpExecute" Then
-			' This only enables items. Disabling them is left to other code when the environment
-			' cannot be loaded.
+			' This only enables items. Disabling them is left to other code when there is no
+			' licence.
 			If Common.CheckLicense(False) Then
 				Me.mnuFileOpen.Enabled = True
 				Me.mnuFileSave.Enabled = True

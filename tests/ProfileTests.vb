@@ -193,7 +193,7 @@ Public Class ProfileTests
         Dim runs As Integer, selected As Integer = -1
         InMainWindow(Sub(f)
                          Profile(f, Block, New List(Of String))
-                         Ui.Invoke(f, "LoadUnits")
+                         Ui.Invoke(f, "ClearUnits")
                          OpenRun(f, 0)
                          runs = CType(Ui.Field(f, "dataMasterRun"), DataTable).Rows.Count
                          Results(f).SelectedIndex = 0
