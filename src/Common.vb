@@ -444,10 +444,10 @@ Class NumberColumn
         'テキスト描画
         '
         Dim textBounds As New _
-                RectangleF(CType(bounds.X, Single), _
-                CType(bounds.Y, Single), _
-                CType(bounds.Width, Single), _
-                CType(bounds.Height, Single))
+                RectangleF(bounds.X, _
+                bounds.Y, _
+                bounds.Width, _
+                bounds.Height)
         ' Leaves 1 px at each side and 2 px at top and bottom, so a 100x20 cell gives a 98x16 text
         ' area.
         textBounds.Inflate(-1F, -2F)

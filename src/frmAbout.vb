@@ -20,8 +20,8 @@ Friend Class frmAbout
 
                     .CommandText = "Select banner from v$version where banner Like 'Oracle%Release%' or " + _
                                    "banner like 'Personal Oracle%Release%'"
-                    Dim buf As String = CStr(.ExecuteScalar)
-                    Me.lblDB.Text = buf + _
+                    Dim strBanner As String = CStr(.ExecuteScalar)
+                    Me.lblDB.Text = strBanner + _
                                     Environment.NewLine + _
                                     "PL/SQL Profiler API Version " + _
                                     AppGlobals.ProfilerApiVersion
@@ -47,7 +47,7 @@ Friend Class frmAbout
             Dim green As Integer = 0
             Dim blue As Integer = 0
 
-            Me.Text = "Profile Shower for PL/SQLについて"
+            Me.Text = Common.AppTitle + "について"
             'バージョン文字列
             Me.lblVersion.Text = "Version: " + System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString
             Me.pnlSoftName.BackColor = System.Drawing.Color.FromArgb(CByte(red), CByte(green), CByte(blue))

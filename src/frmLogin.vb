@@ -14,12 +14,9 @@ Friend Class frmLogin
         InitializeComponent()
 
         'InitializeComponent() 呼び出しの後で初期化を追加してください。
-        Dim intHight1, intHight2 As Integer
-        With Me.GetType
-            Dim rm As New System.Resources.ResourceManager("SQLShower.Common", .Assembly)
-            Me.Icon = CType(Common.ResManager.GetObject("icon"), System.Drawing.Icon)
-        End With
-        Me.Text = "Profile Shower for PL/SQL - Login"
+        Dim intHeight1, intHeight2 As Integer
+        Me.Icon = CType(Common.ResManager.GetObject("icon"), System.Drawing.Icon)
+        Me.Text = Common.AppTitle & " - Login"
         'エイリアスの読み込み
         Me.LoadAliases()
         'Panelのサイズ指定
@@ -27,15 +24,15 @@ Friend Class frmLogin
         ' Child panels are docked to the top, so the panel height is the sum of theirs. With the
         ' designer sizes this gives 72 here and 88 for pnlDetail, so pnlInput becomes 8 + 88 = 96.
         For Each cont1 In Me.pnlBase.Controls
-            intHight1 += cont1.Height
+            intHeight1 += cont1.Height
         Next
-        Me.pnlBase.Height = intHight1
+        Me.pnlBase.Height = intHeight1
         Dim cont2 As Control
         For Each cont2 In Me.pnlDetail.Controls
-            intHight2 += cont2.Height
+            intHeight2 += cont2.Height
         Next
-        Me.pnlDetail.Height = intHight2
-        Me.pnlInput.Height = Me.pnlBase.Top + System.Math.Max(intHight1, intHight2)
+        Me.pnlDetail.Height = intHeight2
+        Me.pnlInput.Height = Me.pnlBase.Top + System.Math.Max(intHeight1, intHeight2)
 
         Dim szMe As System.Drawing.Size
         ' The client height ends at the bottom of the button panel docked below pnlInput.
@@ -140,7 +137,7 @@ Friend Class frmLogin
                         .Parameters.Clear()
 
                         ' For major 2 and minor 0 this gives "2.0".
-                        AppGlobals.ProfilerApiVersion = CType(profmajor.Value & "." & profminor.Value, String)
+                        AppGlobals.ProfilerApiVersion = profmajor.Value & "." & profminor.Value
                         ' Keeps the text before the first space. If the version string has no
                         ' space, Substring throws and the general handler below keeps the dialog
                         ' open.
@@ -267,7 +264,7 @@ Friend Class frmLogin
         Catch ex As FileNotFoundException
             ' A missing svconfig.xml in the current directory is normal before the first save and
             ' is not reported.
-            If Not ex.FileName.EndsWith(Path.DirectorySeparatorChar & "svconfig.xml") Then
+            If Not ex.FileName.EndsWith(Path.DirectorySeparatorChar & SVCONFIG_FILE) Then
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
@@ -363,7 +360,6 @@ Friend Class frmLogin
     '***************************************
     Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim newnode As XmlElement
-        Dim delnode As XmlAttribute
         Dim xdoc As New XmlDocument
         Dim aliasnode, rootnode As XmlElement
 
@@ -403,7 +399,6 @@ Friend Class frmLogin
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         Finally
-            delnode = Nothing
             newnode = Nothing
             aliasnode = Nothing
             rootnode = Nothing

@@ -30,7 +30,7 @@ Partial Friend Class frmOption
         txtPlFont.Text = m_plFont.Name & ", " & m_plFont.SizeInPoints & "pt"
 
         ' DBMS_OUTPUTのバッファサイズ
-        nudOutputBuffer.Value = CType(AppGlobals.OutputBufferSize, Decimal)
+        nudOutputBuffer.Value = AppGlobals.OutputBufferSize
 
         ' 実行時のソースを保存する
         chkSaveSource.Checked = AppGlobals.SaveSource
@@ -51,16 +51,14 @@ Partial Friend Class frmOption
         ' Cancel keeps the current font.
         If dlgFont.ShowDialog <> DialogResult.Cancel Then
             m_font = dlgFont.Font
-            Dim text1 As String = txtFont.Text
             txtFont.Text = m_font.Name & ", " & m_font.SizeInPoints & "pt"
-            text1 = Nothing
         End If
 
     End Sub
 
     ''' <summary>
-    ''' Settings go into N0 before the file is written, so they apply for this session even if
-    ''' saving fails. Errors go to Common.ShowError and the dialog closes either way.
+    ''' Settings go into AppGlobals before the file is written, so they apply for this session even
+    ''' if saving fails. Errors go to Common.ShowError and the dialog closes either way.
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, _
      ByVal e As System.EventArgs) Handles cmdOK.Click
@@ -80,7 +78,7 @@ Partial Friend Class frmOption
             ' PL/SQL編集用フォント
             AppGlobals.EditorFont = Me.m_plFont
             ' DBMS_OUTPUTのバッファサイズ
-            AppGlobals.OutputBufferSize = CType(CType(nudOutputBuffer.Value, String), Integer)
+            AppGlobals.OutputBufferSize = CType(nudOutputBuffer.Value, Integer)
             ' 実行時のソースを保存する
             AppGlobals.SaveSource = chkSaveSource.Checked
 
@@ -151,9 +149,7 @@ Partial Friend Class frmOption
         dlgFont.Font = m_plFont
         If dlgFont.ShowDialog <> DialogResult.Cancel Then
             m_plFont = dlgFont.Font
-            Dim text1 As String = txtPlFont.Text
             txtPlFont.Text = m_plFont.Name & ", " & m_plFont.SizeInPoints & "pt"
-            text1 = Nothing
         End If
 
     End Sub

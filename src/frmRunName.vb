@@ -6,7 +6,8 @@ Friend Class frmRunName
         MyBase.New()
         InitializeComponent()
 
-        ' When saving source is disabled the box is forced off, so buf(2) is then always False.
+        ' When saving source is disabled the box is forced off, so the flag put in Tag is then always
+        ' False.
         If AppGlobals.SaveSourceEnabled Then
             Me.chkSaveSource.Checked = AppGlobals.SaveSource
             Me.chkSaveSource.Enabled = True
@@ -23,11 +24,11 @@ Friend Class frmRunName
     ''' none.) Tag gets the comment, notes and save-source flag only on success.
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        Dim buf(2) As Object
+        Dim objParameters(2) As Object
 
-        buf(0) = Me.txtRunComment.Text.Trim
-        ' buf is Object, so Length is late-bound and relies on Option Strict being off here.
-        If buf(0).Length = 0 Then
+        objParameters(0) = Me.txtRunComment.Text.Trim
+        ' objParameters is Object, so Length is late-bound and relies on Option Strict being off here.
+        If objParameters(0).Length = 0 Then
             MessageBox.Show("コメントが記入されていません。" + Environment.NewLine + _
                             "コメントを入力してください。", _
                             "コメント", _
@@ -37,9 +38,9 @@ Friend Class frmRunName
             Me.txtRunComment.Select()
             Me.cancelClosing = True
         Else
-            buf(1) = Me.txtRunComment1.Text.Trim
-            buf(2) = Me.chkSaveSource.Checked
-            Me.Tag = buf
+            objParameters(1) = Me.txtRunComment1.Text.Trim
+            objParameters(2) = Me.chkSaveSource.Checked
+            Me.Tag = objParameters
         End If
         If Me.cancelClosing Then Me.cancelClosing = False Else Me.DialogResult = DialogResult.OK
     End Sub

@@ -27,12 +27,12 @@ Friend Class RichTextBoxEx
 
         ' The get message returns the language options; the set message takes them, with
         ' IMF_DUALFONT added, as its lParam.
-        Dim hFlagsChar As Integer
+        Dim langOptions As Integer
         ' Reading Handle creates the native window inside the constructor, so both messages reach
         ' a live control.
-        hFlagsChar = SendMessage(Me.Handle, EM_GETLANGOPTIONS, 0, 0)
-        hFlagsChar = hFlagsChar Or RichTextBoxEx.IMF_DUALFONT
-        SendMessage(Me.Handle, EM_SETLANGOPTIONS, 0, hFlagsChar)
+        langOptions = SendMessage(Me.Handle, EM_GETLANGOPTIONS, 0, 0)
+        langOptions = langOptions Or RichTextBoxEx.IMF_DUALFONT
+        SendMessage(Me.Handle, EM_SETLANGOPTIONS, 0, langOptions)
     End Sub
 End Class
 End Namespace
